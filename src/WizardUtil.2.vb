@@ -4,14 +4,6 @@ Imports VB = Microsoft.VisualBasic
 Imports System.Object
 Partial Module WizardUtil
 
-    'Banner appears at the top of the model
-    Public Const Banner As String = "/*" & vbCrLf & _
-        "  Aspen Custom Modeler (TM) Library" & vbCrLf & _
-        "  Copyright, 1997-2013 Northwind Process Systems. All rights reserved." & vbCrLf & _
-        "     This copyright statement must not be deleted and must be" & vbCrLf & _
-        "     included in any modification or adaptation of this Model." & vbCrLf & _
-        "*/" & vbCrLf & vbCrLf
-
     Function ClsDistModel(ByVal MyKinModule As KINPROCLib.KinModule, ByVal iCls As Short, ByVal Parent As String, ByVal GenCompact As Short) As String
 
         ClsDistModel = ""

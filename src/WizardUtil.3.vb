@@ -1,18 +1,6 @@
 Partial Module WizardUtil
 
     ''' <summary>
-    ''' Prepended to every generated model right after its Model line. It ends with two line breaks
-    ''' so the declarations that follow start after a blank line. Its own text requires it to be
-    ''' kept in any modified model.
-    ''' </summary>
-    Public Const Banner As String = "/*" & ControlChars.NewLine & _
-        "  Aspen Custom Modeler (TM) Library" & ControlChars.NewLine & _
-        "  Copyright, 1997-2013 Example Software, Inc. All rights reserved." & ControlChars.NewLine & _
-        "     This copyright statement must not be deleted and must be" & ControlChars.NewLine & _
-        "     included in any modification or adaptation of this Model." & ControlChars.NewLine & _
-        "*/" & ControlChars.NewLine & ControlChars.NewLine
-
-    ''' <summary>
     ''' Returns only a block of equations, with no Model line or banner. The text uses iRxn, iCfg,
     ''' T, C_TO_K, R, hr_TO_s, K, Rate and DrvForce, so the model it is pasted into must declare all
     ''' of them.

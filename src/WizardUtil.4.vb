@@ -9,12 +9,6 @@ Imports ACM_WIZARD_UTILITES_LIBRARY
 Partial Module WizardUtil
 
    ''' <summary>
-   ''' Placed after the "Model" header line of every generated model. The text uses CRLF line breaks
-   ''' throughout.
-   ''' </summary>
-   Public Const Banner As String = "/*" & vbCrLf & "  Aspen Custom Modeler (TM) Library" & vbCrLf & "*/" & vbCrLf & vbCrLf
-
-   ''' <summary>
    ''' Builds the adsorption-term model text. Every type name is the module name plus a fixed
    ''' suffix, e.g. module "M" gives model "MGLHHWClsDist", which refers to "MRxnCfg",
    ''' "MRxnCfgModel" and "MMf2Conc"; those models must exist under exactly these names.

@@ -6,17 +6,6 @@ Imports Infragistics.Win.UltraWinGrid
 Partial Module WizardUtil
 
  ''' <summary>
- ''' This is inserted after the Model line of every generated model, and its text states that it
- ''' must remain in adaptations.
- ''' </summary>
- Public Const Banner As String = "/*" & vbCrLf & _
-                                 "  Process Modeler (TM) Library" & vbCrLf & _
-                                 "  Copyright, 1997-2013 Example Modeling Software, Inc. All rights reserved." & vbCrLf & _
-                                 "     This copyright statement must not be deleted and must be" & vbCrLf & _
-                                 "     included in any modification or adaptation of this Model." & vbCrLf & _
-                                 "*/" & vbCrLf & vbCrLf
-
- ''' <summary>
  ''' Builds the complete LHHW rate model text; MyKinModule supplies only the name prefix. Most
  ''' equations are paired with a colon line that repeats the same expression, so keep both in step
  ''' when either changes.

@@ -4,11 +4,6 @@ Imports System.Resources
 Imports System.Reflection
 Imports AspenCustomModelerLibrary
 Partial Module WizardUtil
-    ''' <summary>
-    ''' Placed after the Model line of every generated template; it is a block comment in the model
-    ''' language, so it adds no equations.
-    ''' </summary>
-    Public Const Banner As String = "/*" & vbCrLf & "  Aspen Custom Modeler (TM) Library" & vbCrLf & "  Copyright, 1997-2013 Northwind Process Software Ltd. All rights reserved." & vbCrLf & "     This copyright statement must not be deleted and must be" & vbCrLf & "     included in any modification or adaptation of this Model." & vbCrLf & "*/" & vbCrLf & vbCrLf
 
 #Region "Generate template models"
 

@@ -27,6 +27,12 @@ Friend Class FrmCompile
 		
 	End Sub
 	
+    ' Mono's Form.Close validates every child control; closing the dialog validates none, as on
+    ' Windows.
+    Public Overrides Function ValidateChildren() As Boolean
+        Return True
+    End Function
+
     Private Sub CmdCancel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles CmdCancel.Click
         ' CmdCancel is also the form's CancelButton and has CausesValidation = False, so it closes
         ' the form even while TxtID holds an invalid ID.

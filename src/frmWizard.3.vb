@@ -105,6 +105,12 @@ Partial Friend Class frmWizard
         ShowHtmlHelp(217)
     End Sub
 
+    ' Mono's Form.Close validates every child control, those of hidden steps too; closing the
+    ' wizard validates none, as on Windows.
+    Public Overrides Function ValidateChildren() As Boolean
+        Return True
+    End Function
+
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
         Me.Close()
     End Sub

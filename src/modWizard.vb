@@ -1,6 +1,4 @@
 Imports System.Runtime.InteropServices
-Imports System.Windows.Forms.Control
-Imports System.Windows.Forms.Form
 Module modWizard
     Public Const WIZARD_NAME As String = "WizardTemplate"
     ' Constants required for ShowHelp
@@ -128,7 +126,7 @@ ByVal sReplacement2 As String) As String
     End Function
 
     Public Function AddToAddInCommandBar(ByVal VBInst As Object, ByVal sCaption As String, _
-                                         ByVal oBitmap) As Object
+                                         ByVal oBitmap As System.Drawing.Image) As Object
         Dim Bar As Object
         Dim Button As Object
         Dim ControlPos As Short
