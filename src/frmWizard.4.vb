@@ -504,7 +504,7 @@ Partial Friend Class frmWizard
         ' DistGlb under the "ModDist" prefix.
         If Val(NUDGlb3.Value) > Val(NUDGlb2.Value) Then
             MsgBox("Number of module distributed variables has to be greater than or equal to that of module distributed equations.", MsgBoxStyle.OkOnly, "Reactions model wizard")
-            NUDGlb2.Text = NUDGlb3.Text
+            NUDGlb2.Value = NUDGlb3.Value
             Exit Sub
         End If
 

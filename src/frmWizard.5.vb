@@ -115,11 +115,14 @@ Partial Friend Class frmWizard
 		' The five count boxes are loaded from the stored collections, so the spinners show what
 		' the class already declares.
 		objKinCls0 = MyKinModule.KinCls.Item((strCls0Selected))
-		NUDCls0.Text = objKinCls0.NDCls.Var.Count
-		NUDCls1.Text = objKinCls0.NDCls.Eqn.Count
-		NUDCls2.Text = objKinCls0.DistCls.Var.Count
-		NUDCls3.Text = objKinCls0.DistCls.Eqn.Count
-		NUDCls4.Text = objKinCls0.NDCls.Param.Count
+		' bInitial keeps the count rules quiet while the chosen class's counts are loaded one by one.
+		bInitial = True
+		NUDCls0.Value = objKinCls0.NDCls.Var.Count
+		NUDCls1.Value = objKinCls0.NDCls.Eqn.Count
+		NUDCls2.Value = objKinCls0.DistCls.Var.Count
+		NUDCls3.Value = objKinCls0.DistCls.Eqn.Count
+		NUDCls4.Value = objKinCls0.NDCls.Param.Count
+		bInitial = False
 
         ' An edit button is enabled only when its count is above zero, because at zero there is
         ' nothing to declare.
@@ -171,6 +174,7 @@ Partial Friend Class frmWizard
     End Sub
 
     Private Sub NUDCls0_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NUDCls0.ValueChanged
+        If bInitial Then Exit Sub
         ' Variables must never be fewer than equations. Resetting Value to the equation count
         ' raises ValueChanged again with the corrected value, so that second pass runs InitVars.
         ' The Return stops this pass from initialising the rejected count. Example: with 3
@@ -195,6 +199,7 @@ Partial Friend Class frmWizard
     End Sub
 
     Private Sub NUDCls1_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NUDCls1.ValueChanged
+        If bInitial Then Exit Sub
         ' The same rule seen from the equation side. The equation count is clamped down to the
         ' variable count, and the re-raised ValueChanged initialises the clamped value.
         If Val(NUDCls1.Value) > Val(NUDCls0.Value) Then
@@ -214,6 +219,7 @@ Partial Friend Class frmWizard
     End Sub
 
     Private Sub NUDCls2_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NUDCls2.ValueChanged
+        If bInitial Then Exit Sub
         ' The distributed variable and equation counts follow the same rule as the non-distributed
         ' pair, clamping and re-raising ValueChanged in the same way.
         If Val(NUDCls3.Value) > Val(NUDCls2.Value) Then
@@ -235,6 +241,7 @@ Partial Friend Class frmWizard
     End Sub
 
     Private Sub NUDCls3_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NUDCls3.ValueChanged
+        If bInitial Then Exit Sub
         If Val(NUDCls3.Value) > Val(NUDCls2.Value) Then
             MsgBox("Number of class distributed equations can not exceed that of class distributed variables.", MsgBoxStyle.OkOnly, "Reactions model wizard")
             NUDCls3.Value = NUDCls2.Value
@@ -281,11 +288,13 @@ Partial Friend Class frmWizard
 		
 		objKinCls1 = MyKinModule.KinCls.Item(strCls1Selected)
 		
-        NUDRxn0.Text = objKinCls1.NDRxn.Var.Count
-		NUDRxn1.Text = objKinCls1.NDRxn.Eqn.Count
-		NUDRxn2.Text = objKinCls1.DistRxn.Var.Count
-		NUDRxn3.Text = objKinCls1.DistRxn.Eqn.Count
-		NUDRxn4.Text = objKinCls1.NDRxn.Param.Count
+        bInitial = True
+        NUDRxn0.Value = objKinCls1.NDRxn.Var.Count
+		NUDRxn1.Value = objKinCls1.NDRxn.Eqn.Count
+		NUDRxn2.Value = objKinCls1.DistRxn.Var.Count
+		NUDRxn3.Value = objKinCls1.DistRxn.Eqn.Count
+		NUDRxn4.Value = objKinCls1.NDRxn.Param.Count
+		bInitial = False
 
         If CDbl(NUDRxn0.Text) = 0 Then
             CommandRxnEdit0.Enabled = False
@@ -332,6 +341,7 @@ Partial Friend Class frmWizard
     End Sub
 
     Private Sub NUDRxn0_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NUDRxn0.ValueChanged
+        If bInitial Then Exit Sub
         ' Reaction non-distributed variables must never be fewer than reaction non-distributed
         ' equations. Setting Value back to the equation count re-runs this handler with the
         ' corrected count.
@@ -352,9 +362,10 @@ Partial Friend Class frmWizard
     End Sub
 
     Private Sub NUDRxn1_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NUDRxn1.ValueChanged
+        If bInitial Then Exit Sub
         If Val(NUDRxn1.Value) > Val(NUDRxn0.Value) Then
             MsgBox("Number of reaction non-distributed equations can not exceed that of reaction non-distributed variables.", MsgBoxStyle.OkOnly, "Reactions model wizard")
-            NUDRxn1.Text = NUDRxn0.Text
+            NUDRxn1.Value = NUDRxn0.Value
             Return
         End If
 
@@ -369,6 +380,7 @@ Partial Friend Class frmWizard
     End Sub
 
     Private Sub NUDRxn2_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NUDRxn2.ValueChanged
+        If bInitial Then Exit Sub
         ' Reaction distributed variables must be at least the reaction distributed equations. The
         ' value is clamped and the re-raised event initialises it.
         If Val(NUDRxn3.Value) > Val(NUDRxn2.Value) Then
@@ -389,6 +401,7 @@ Partial Friend Class frmWizard
     End Sub
 
     Private Sub NUDRxn3_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NUDRxn3.ValueChanged
+        If bInitial Then Exit Sub
         If Val(NUDRxn3.Value) > Val(NUDRxn2.Value) Then
             MsgBox("Number of reaction distributed equations can not exceed that of reaction distributed variables.", MsgBoxStyle.OkOnly, "Reactions model wizard")
             NUDRxn3.Value = NUDRxn2.Value
