@@ -145,6 +145,13 @@ Friend Class frmCreateRxnStruct
         Dim Shift As Short = eventArgs.KeyData \ &H10000
 
 
+        ' Mono raises no HelpRequested for F1, so the key asks for help here; suppressing the key
+        ' keeps Windows from asking a second time.
+        If KeyCode = System.Windows.Forms.Keys.F1 Then
+            eventArgs.SuppressKeyPress = True
+            OnHelpRequested(New HelpEventArgs(MousePosition))
+        End If
+
         ' Enter runs the same path as OK, but only when a name has been typed.
         If KeyCode = System.Windows.Forms.Keys.Return Then
             If txtname.Text <> "" Then

@@ -37,9 +37,31 @@ Friend Class DialogDriver
     Public Shared Sub TypeInto(ByVal Grid As DataGridView, ByVal Row As Integer, ByVal Column As String, ByVal Text As String)
         Grid.CurrentCell = Grid.Rows(Row).Cells(Column)
         Grid.BeginEdit(True)
-        Grid.EditingControl.Text = Text
+        If TypeOf Grid.EditingControl Is ComboBox Then
+            DirectCast(Grid.EditingControl, ComboBox).SelectedItem = Text
+        Else
+            Grid.EditingControl.Text = Text
+        End If
         Grid.EndEdit()
     End Sub
+
+    ''' <summary>Raises a key press on a control as Windows Forms does for a key typed into it.</summary>
+    Public Shared Sub Press(ByVal Target As Control, ByVal Key As Keys)
+        GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Target, {New KeyEventArgs(Key)})
+    End Sub
+
+    ''' <summary>What the stand-in simulation prints while Action runs.</summary>
+    Public Shared Function Printed(ByVal Action As Action) As String
+        Dim Before As TextWriter = Console.Out
+        Dim Capture As New StringWriter
+        Console.SetOut(Capture)
+        Try
+            Action()
+        Finally
+            Console.SetOut(Before)
+        End Try
+        Return Capture.ToString()
+    End Function
 
     Private Sub Ticker_Tick(ByVal sender As Object, ByVal e As EventArgs)
         DirectCast(sender, Timer).Stop()

@@ -29,10 +29,15 @@ Imports KINPROCLib
         Dim Captions As New List(Of String)
         Dim Summary As String = Nothing
         Dim Confirmation As String = Nothing
+        Dim Help As String = Nothing
         Using Driver As New DialogDriver(
             Sub()
                 W = DialogDriver.Find(Of frmWizard)()
                 Captions.Add(W.Text)
+                Help = DialogDriver.Printed(Sub()
+                                                W.btnHelp.PerformClick()
+                                                DialogDriver.Press(W, Keys.F1)
+                                            End Sub)
                 W.btnNext.PerformClick()
             End Sub,
             Sub()
@@ -73,6 +78,7 @@ Imports KINPROCLib
         End Using
 
         Assert.That(Captions, [Is].EqualTo({"ART Reactions Model Wizard - step 1 of 7", "ART Reactions Model Wizard - step 7 of 7"}))
+        Assert.That(Help, [Is].EqualTo(String.Concat(Enumerable.Repeat("ShowContextHelp ACMLibRef 217" & Environment.NewLine, 2))))
         StringAssert.Contains("Reactions Model ID: Kin1", Summary)
         StringAssert.Contains("Kin1ModNDVar2, 0, Free", Summary)
         StringAssert.Contains("CatClsNDVar1, 0, Free", Summary)
@@ -100,7 +106,9 @@ Imports KINPROCLib
                 W.btnNext.PerformClick()
             End Sub,
             Sub()
-                For Each BadID As String In {"Model", " ", "ABCDEFGHIJKLM", "1Kin", "_Kin"}
+                W.TxtID.Text = "Model"
+                DialogDriver.Press(W.TxtID, Keys.Enter)
+                For Each BadID As String In {" ", "ABCDEFGHIJKLM", "1Kin", "_Kin"}
                     EnterID(W, BadID)
                 Next
                 EnterID(W, "Taken")
