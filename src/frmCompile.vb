@@ -272,6 +272,8 @@ ErrHandler:
 
 
         'Check more
+        ' Validation runs again on Enter and on leaving the box, so the classes are read afresh.
+        KinClass.Clear()
         Call FindKinClass(ACMSim, TxtID.Text, KinClass)
 
         For Index = 1 To KinClass.Count()

@@ -42,7 +42,7 @@ Partial Class frmConfirm
 		Me.TxtList.ReadOnly = True
 		Me.TxtList.ScrollBars = System.Windows.Forms.ScrollBars.Both
 		Me.TxtList.Size = New System.Drawing.Size(400, 240)
-		Me.TxtList.TabIndex = 1
+		Me.TxtList.TabIndex = 2
 		Me.TxtList.WordWrap = False
 		'
 		'CmdOK
@@ -50,7 +50,7 @@ Partial Class frmConfirm
 		Me.CmdOK.Location = New System.Drawing.Point(337, 282)
 		Me.CmdOK.Name = "CmdOK"
 		Me.CmdOK.Size = New System.Drawing.Size(75, 23)
-		Me.CmdOK.TabIndex = 2
+		Me.CmdOK.TabIndex = 1
 		Me.CmdOK.Text = "OK"
 		'
 		'frmConfirm

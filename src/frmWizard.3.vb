@@ -19,6 +19,8 @@ Partial Friend Class frmWizard
         mbFinishOK = False
 
         LoadResStrings(Me)
+        ' Mono scales the step panels over the navigation bar; the bar stays in front.
+        picNav.BringToFront()
 
         chkShowIntro.Visible = False
 

@@ -35,7 +35,9 @@ Imports AspenCustomModelerLibrary
         Using Driver As New DialogDriver(
             Sub()
                 Dim D As FrmCompile = DialogDriver.Find(Of FrmCompile)()
-                EnterID(D, "K1")
+                D.TxtID.Focus()
+                D.TxtID.Text = "K1"
+                DialogDriver.Press(D.TxtID, Keys.Enter)
                 Compiled = DialogDriver.Printed(AddressOf D.CmdCompile.PerformClick)
                 D.CmdCancel.PerformClick()
             End Sub)
