@@ -50,6 +50,13 @@ Friend Class DialogDriver
         GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Target, {New KeyEventArgs(Key)})
     End Sub
 
+    ''' <summary>Whether a control takes a character typed into it.</summary>
+    Public Shared Function Takes(ByVal Target As Control, ByVal Typed As Char) As Boolean
+        Dim e As New KeyPressEventArgs(Typed)
+        GetType(Control).GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Target, {e})
+        Return Not e.Handled
+    End Function
+
     ''' <summary>What the stand-in simulation prints while Action runs.</summary>
     Public Shared Function Printed(ByVal Action As Action) As String
         Dim Before As TextWriter = Console.Out

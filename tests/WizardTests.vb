@@ -47,6 +47,13 @@ Imports KINPROCLib
             Sub()
                 W.NUDGlb0.Value = 2
                 W.NUDGlb1.Value = 1
+                W.CommandGlbEdit0.PerformClick()
+            End Sub,
+            Sub()
+                Dim D As FrmEditVar = DialogDriver.Find(Of FrmEditVar)()
+                Captions.Add(D.Text)
+                DialogDriver.TypeInto(D.grdLib, 0, "Name", "Temp")
+                D.CommandOK2.PerformClick()
                 W.btnNext.PerformClick()
             End Sub,
             Sub()
@@ -77,13 +84,13 @@ Imports KINPROCLib
             Assert.That(Driver.Messages, [Is].Empty)
         End Using
 
-        Assert.That(Captions, [Is].EqualTo({"ART Reactions Model Wizard - step 1 of 7", "ART Reactions Model Wizard - step 7 of 7"}))
+        Assert.That(Captions, [Is].EqualTo({"ART Reactions Model Wizard - step 1 of 7", "Declare module non-distributed variables", "ART Reactions Model Wizard - step 7 of 7"}))
         Assert.That(Help, [Is].EqualTo(String.Concat(Enumerable.Repeat("ShowContextHelp ACMLibRef 217" & Environment.NewLine, 2))))
         StringAssert.Contains("Reactions Model ID: Kin1", Summary)
-        StringAssert.Contains("Kin1ModNDVar2, 0, Free", Summary)
+        StringAssert.Contains("Temp, 0, Free" & vbCrLf & "    Kin1ModNDVar2, 0, Free", Summary)
         StringAssert.Contains("CatClsNDVar1, 0, Free", Summary)
         StringAssert.Contains("CatRxnNDVar1, 0, Free", Summary)
-        Assert.That(File.ReadAllText(Path.Combine(Folder, "Kin1.Models", "Kin1ModND.txt")), Does.Contain("Kin1ModNDVar1 as realvariable (Free,0);"))
+        Assert.That(File.ReadAllText(Path.Combine(Folder, "Kin1.Models", "Kin1ModND.txt")), Does.Contain("Temp as realvariable (Free,0);"))
         Assert.That(File.ReadAllText(Path.Combine(Folder, "Kin1.Structures", "Kin1ClsParamUnion.txt")), Does.Contain("RxnClass.Valid + ([""Cat"",""Hom""])"))
         For Each Written As String In {"Kin1.Models/CatClsND", "Kin1.Models/HomRxnRate", "Kin1.Models/Kin1RxnModel", "Kin1.Builtin/Kin1CalcKeq", "Kin1.Information/Kin1CustomInfo"}
             Assert.That(File.Exists(Path.Combine(Folder, Written & ".txt")), Written)
@@ -100,12 +107,14 @@ Imports KINPROCLib
         Dim W As frmWizard = Nothing
         Dim FocusAfterTaken As String = Nothing
         Dim NameShown As New List(Of String)
+        Dim Taken As String = Nothing
         Using Driver As New DialogDriver(
             Sub()
                 W = DialogDriver.Find(Of frmWizard)()
                 W.btnNext.PerformClick()
             End Sub,
             Sub()
+                Taken = String.Concat("aZ9_- .(".Where(Function(c) DialogDriver.Takes(W.TxtID, c)))
                 W.TxtID.Text = "Model"
                 DialogDriver.Press(W.TxtID, Keys.Enter)
                 For Each BadID As String In {" ", "ABCDEFGHIJKLM", "1Kin", "_Kin"}
@@ -133,6 +142,7 @@ Imports KINPROCLib
                 "Reactions Model ""Taken"" may already exist. (Structure ""TakenClsParamUnion"" already exists.)" & vbCrLf & "Please enter another ID.",
                 """Model"" is reserved name by ACM. Please choose another Module ID."}))
         End Using
+        Assert.That(Taken, [Is].EqualTo("aZ9_"))
         Assert.That(FocusAfterTaken, [Is].EqualTo("TxtID"))
         Assert.That(NameShown, [Is].EqualTo({"Kin2", "Kin2"}))
     End Sub
