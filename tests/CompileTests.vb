@@ -1,13 +1,8 @@
-Imports AspenCustomModelerLibrary
-
 <TestFixture> Public Class CompileTests
-    Private Folder As String
-    Private Sim As AspenModelerSimulation
+    Inherits SimulationFixture
 
     ' A module laid out the way the compile dialog looks for it, with classes Cat and Hom.
     <SetUp> Public Sub MakeModule()
-        Folder = Path.Combine(Path.GetTempPath(), "compile-" & Guid.NewGuid().ToString("N"))
-        Sim = New AspenModelerSimulation(Folder)
         For Each Suffix As String In {"ModNDModel", "ModDistModel", "ClsDistModelUnion", "RxnNDModelUnion", "RxnDistModelUnion", "RxnCfgModel", "RxnModel"}
             Sim.CreateType("K1" & Suffix, "Model K1" & Suffix & vbCrLf & "End", "K1")
         Next
@@ -18,10 +13,6 @@ Imports AspenCustomModelerLibrary
                 Sim.CreateType(Cls & Suffix, "Model " & Cls & Suffix & vbCrLf & "End", "K1")
             Next
         Next
-    End Sub
-
-    <TearDown> Public Sub RemoveModule()
-        Directory.Delete(Folder, True)
     End Sub
 
     Private Shared Sub EnterID(ByVal D As FrmCompile, ByVal ID As String)

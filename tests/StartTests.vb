@@ -1,7 +1,7 @@
 <TestFixture> Public Class StartTests
+    Inherits SimulationFixture
 
     <Test> Public Sub TheExampleRunsAJobOnASimulationFolder()
-        Dim Folder As String = Path.Combine(Path.GetTempPath(), "start-" & Guid.NewGuid().ToString("N"))
         Dim ExitCode As Integer
         Using Driver As New DialogDriver(
             Sub()
@@ -13,6 +13,5 @@
         End Using
         Assert.That(ExitCode, [Is].EqualTo(0))
         Assert.That(File.ReadAllText(Path.Combine(Folder, "Flowsheet", "Reactions", "R1.struct")), [Is].EqualTo("ARTRxnCfg"))
-        Directory.Delete(Folder, True)
     End Sub
 End Class

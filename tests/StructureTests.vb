@@ -1,17 +1,5 @@
-Imports AspenCustomModelerLibrary
-
 <TestFixture> Public Class StructureTests
-    Private Folder As String
-    Private Sim As AspenModelerSimulation
-
-    <SetUp> Public Sub MakeSimulation()
-        Folder = Path.Combine(Path.GetTempPath(), "structure-" & Guid.NewGuid().ToString("N"))
-        Sim = New AspenModelerSimulation(Folder)
-    End Sub
-
-    <TearDown> Public Sub RemoveSimulation()
-        Directory.Delete(Folder, True)
-    End Sub
+    Inherits SimulationFixture
 
     Private Function Create(ParamArray Names As String()) As List(Of String)
         Dim Messages As List(Of String) = Nothing

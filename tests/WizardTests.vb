@@ -1,18 +1,7 @@
-Imports AspenCustomModelerLibrary
 Imports KINPROCLib
 
 <TestFixture> Public Class WizardTests
-    Private Folder As String
-    Private Sim As AspenModelerSimulation
-
-    <SetUp> Public Sub MakeSimulation()
-        Folder = Path.Combine(Path.GetTempPath(), "wizard-" & Guid.NewGuid().ToString("N"))
-        Sim = New AspenModelerSimulation(Folder)
-    End Sub
-
-    <TearDown> Public Sub RemoveSimulation()
-        Directory.Delete(Folder, True)
-    End Sub
+    Inherits SimulationFixture
 
     Private Sub AddType(ByVal Name As String)
         Sim.CreateType(Name, "Model " & Name & vbCrLf & "End", "Existing")
