@@ -4,7 +4,7 @@ Imports Infragistics.Win.UltraWinGrid
 ''' </summary>
 Friend Class FrmEditName
     Inherits System.Windows.Forms.Form
-    Private Target As KINPROCLib.StrColl
+    Private Target As Object
     Private LibTable As New DataTable
     Private bInitial As Boolean = True
 

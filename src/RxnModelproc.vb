@@ -7,7 +7,7 @@ Public Class RxnModelProc
 
 
     Public Sub RunRxnModelWizard(ByVal ACMSim As AspenCustomModelerLibrary.AspenModelerSimulation)
-        Dim frmRxnModWizMgr As New frmWizard
+        Dim frmRxnModWizMgr As frmWizard
 
         ' Create a new instance of the form to be displayed.
         frmRxnModWizMgr = New frmWizard
@@ -19,12 +19,13 @@ Public Class RxnModelProc
         frmRxnModWizMgr.ShowDialog()
 
         ' Release the form instance.
+        frmRxnModWizMgr.Dispose()
         frmRxnModWizMgr = Nothing
 
     End Sub
 
     Public Sub CompileRxnModel(ByVal ACMSim As AspenCustomModelerLibrary.AspenModelerSimulation)
-        Dim frmCompileRxnModel As New FrmCompile
+        Dim frmCompileRxnModel As FrmCompile
 
         ' Create a new instance of the form to be displayed.
         frmCompileRxnModel = New FrmCompile
@@ -35,6 +36,7 @@ Public Class RxnModelProc
         frmCompileRxnModel.ShowDialog()
 
         ' Release the form instance.
+        frmCompileRxnModel.Dispose()
         frmCompileRxnModel = Nothing
 
     End Sub
@@ -49,6 +51,7 @@ Public Class RxnModelProc
         frmCreateRxnStruct.ShowDialog()
 
         ' Release the form instance.
+        frmCreateRxnStruct.Dispose()
         frmCreateRxnStruct = Nothing
 
     End Sub

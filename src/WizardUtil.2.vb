@@ -132,7 +132,7 @@ Partial Module WizardUtil
             MyKinModule.KinCls(iCls).DistCls.Var.Count > 0 Or _
             MyKinModule.KinCls(iCls).DistCls.Eqn.Count > 0 _
             ) Then
-            Prefix = "IRxnCfg.ClsParam(iCls)." & MyKinModule.KinCls(iCls).Name & ".(iSubCls)"
+            Prefix = "IRxnCfg.ClsParam(iCls)." & MyKinModule.KinCls(iCls).Name & "(iSubCls)"
             RxnNDModel = RxnNDModel & RefVars(MyKinModule.KinCls(iCls).NDCls.Param, Prefix, "class global structure variables") & vbCrLf
         End If
 
@@ -160,7 +160,7 @@ Partial Module WizardUtil
         'Include submodel for class non-distributed variables
         If (GenCompact = 0 Or _
            MyKinModule.KinCls(iCls).NDCls.Var.Count > 0 Or _
-           MyKinModule.KinCls(iCls).NDCls.Var.Count > 0 _
+           MyKinModule.KinCls(iCls).NDCls.Eqn.Count > 0 _
            ) Then
             RxnNDModel = RxnNDModel & Indent & "// include submodel for class non-distributed variables" & vbCrLf
             RxnNDModel = RxnNDModel & Indent & "ClsND([iCls]) as external " & MyKinModule.Name & "ClsNDUnion;" & vbCrLf & vbCrLf
@@ -218,7 +218,7 @@ Partial Module WizardUtil
             MyKinModule.KinCls(iCls).DistCls.Var.Count > 0 Or _
             MyKinModule.KinCls(iCls).DistCls.Eqn.Count > 0 _
             ) Then
-            Prefix = "IRxnCfg.ClsParam(iCls)." & MyKinModule.KinCls(iCls).Name & ".(iSubCls)"
+            Prefix = "IRxnCfg.ClsParam(iCls)." & MyKinModule.KinCls(iCls).Name & "(iSubCls)"
             RxnDistModel = RxnDistModel & RefVars(MyKinModule.KinCls(iCls).NDCls.Param, Prefix, "class global structure variables") & vbCrLf
         End If
 

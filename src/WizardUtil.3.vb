@@ -227,9 +227,9 @@ Partial Module WizardUtil
 
         result &= "      EndIf" & ControlChars.NewLine + ControlChars.NewLine
 
-        result &= "   EndIf" & ControlChars.NewLine + ControlChars.NewLine
+        result &= "      Keq(iRxn) = Exp(LnKeq(iRxn));" & ControlChars.NewLine + ControlChars.NewLine
 
-        result &= "   Keq(iRxn) = Exp(LnKeq(iRxn));" & ControlChars.NewLine + ControlChars.NewLine
+        result &= "   EndIf" & ControlChars.NewLine + ControlChars.NewLine
         result &= "END"
 
         Return result

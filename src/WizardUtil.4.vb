@@ -280,9 +280,9 @@ Partial Module WizardUtil
       ' Dividing by DrvScale here is undone by the DrvScale factor in the rate equation.
       ' DrvForceTermRev is divided by the same DrvScale, so the forward and reverse terms stay on
       ' one scale.
-      sText = sText & "          DrvForceTerm(iRxn) = (1.0/DrvScale)*PRODUCT(foreach(c in IRxnCfg.RxnParam(iRxn).ActiveComps)" & vbCrLf
+      sText = sText & "          DrvForceTerm(iRxn) = (1.0/DrvScale)*DFC*PRODUCT(foreach(c in IRxnCfg.RxnParam(iRxn).ActiveComps)" & vbCrLf
       sText = sText & "                                       CompDrvForceTerm(c));" & vbCrLf & vbCrLf
-      sText = sText & "          DrvForceTerm(iRxn) : (1.0/DrvScale)*PRODUCT(foreach(c in IRxnCfg.RxnParam(iRxn).ActiveComps)" & vbCrLf
+      sText = sText & "          DrvForceTerm(iRxn) : (1.0/DrvScale)*DFC*PRODUCT(foreach(c in IRxnCfg.RxnParam(iRxn).ActiveComps)" & vbCrLf
       sText = sText & "                                       CompDrvForceTerm(c));" & vbCrLf & vbCrLf
       sText = sText & "   If (IRxnCfg.RxnParam(iRxn).Reversible ==" & Chr(34) & "Yes" & Chr(34) & ") Then" & vbCrLf
       ' "User-Specified": DFC and DFCRev come from the GLHHW(1) correlations, and KRev equals K.

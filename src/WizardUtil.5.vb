@@ -142,7 +142,7 @@ Partial Module WizardUtil
   ' uses a base of 1d-35.
   RxnRate = RxnRate & "       1 = AdsCompDrvForceTerm(i, c)/Max(ConcUser(c),1d-35)^IRxnCfg.RxnParam(iRxn).LHHW(1).AdsParam(i).Exponent(c);" & vbCrLf
 
-  RxnRate = RxnRate & "       AdsCompDrvForceTerm(i, c) : (ConcUser(c)+1d-35)^IRxnCfg.RxnParam(iRxn).LHHW(1).AdsParam(i).Exponent(c);" & vbCrLf
+  RxnRate = RxnRate & "       AdsCompDrvForceTerm(i, c) : Max(ConcUser(c),1d-35)^IRxnCfg.RxnParam(iRxn).LHHW(1).AdsParam(i).Exponent(c);" & vbCrLf
   RxnRate = RxnRate & "     endfor" & vbCrLf
   RxnRate = RxnRate & "   endfor" & vbCrLf & vbCrLf
 

@@ -145,7 +145,7 @@ Partial Module WizardUtil
         ' 1e-35 so zero or negative concentrations with fractional or negative exponents stay
         ' defined. Example: ConcUser 0.5 with Exponent 2 gives CompDrvForceTerm 0.25.
         Content = Content & "     1 = CompDrvForceTerm(c)/Max(ConcUser(c),1d-35)^IRxnCfg.RxnParam(iRxn).Exponent(c);" & vbCrLf
-        Content = Content & "     CompDrvForceTerm(c) : (ConcUser(c)+1d-35)^IRxnCfg.RxnParam(iRxn).Exponent(c);" & vbCrLf
+        Content = Content & "     CompDrvForceTerm(c) : Max(ConcUser(c),1d-35)^IRxnCfg.RxnParam(iRxn).Exponent(c);" & vbCrLf
         Content = Content & "   endfor" & vbCrLf & vbCrLf
 
         Content = Content & "   if (IRxnCfg.RxnParam(iRxn).CBasis ==""Partial pressure"" AND IRxnCfg.RxnParam(iRxn).PresUnit ==""N/sqm"") then" & vbCrLf
@@ -192,7 +192,7 @@ Partial Module WizardUtil
         Content = Content & "     Endif" & vbCrLf & vbCrLf
         Content = Content & "     for c in  IRxnCfg.RxnParam(iRxn).ActiveCompsRev do" & vbCrLf
         Content = Content & "       1 = CompDrvForceTermRev(c)/Max(ConcUser(c),1d-35)^IRxnCfg.RxnParam(iRxn).ExponentRev(c);" & vbCrLf
-        Content = Content & "       CompDrvForceTermRev(c) : (ConcUser(c)+1d-35)^IRxnCfg.RxnParam(iRxn).ExponentRev(c);" & vbCrLf
+        Content = Content & "       CompDrvForceTermRev(c) : Max(ConcUser(c),1d-35)^IRxnCfg.RxnParam(iRxn).ExponentRev(c);" & vbCrLf
         Content = Content & "     endfor" & vbCrLf & vbCrLf
         Content = Content & "     DFTermrev:" & vbCrLf
         Content = Content & "     DrvForceTermRev(iRxn)  =PRODUCT(foreach(c in IRxnCfg.RxnParam(iRxn).ActiveCompsRev)" & vbCrLf

@@ -26,7 +26,7 @@ Partial Module WizardUtil
         strModelText = ACMSim.GetModelText(strModelText)
         On Error GoTo 0
 
-        RemoveComment((strModelText))
+        RemoveComment(strModelText)
 
         ' Removing all spaces lets the marker match however the model text is spaced.
         strModelText = Replace(strModelText, " ", "")
@@ -83,7 +83,7 @@ ErrHandler:
         Str_Renamed = Mid(Text, PrevStart + 1, PrevEnd - PrevStart - 1)
         Text = Mid(Text, PrevEnd + 1, Len(Text) - PrevEnd)
     End Function
-    Public Sub RemoveComment(ByVal Text)
+    Public Sub RemoveComment(ByRef Text)
         Dim ErrStr As String
         Dim CurrPoint As Short
         Dim Prevpoint As Short
@@ -94,6 +94,8 @@ ErrHandler:
         While CurrPoint > 0
             ErrStr = "*/"
             Prevpoint = InStr(CurrPoint + 1, Text, ErrStr, vbTextCompare) + 2
+            ' An unclosed comment runs to the end of the text.
+            If Prevpoint = 2 Then Prevpoint = Len(Text) + 1
             Text = Mid(Text, 1, CurrPoint - 1) & Mid(Text, Prevpoint)
             ErrStr = "/*"
             CurrPoint = InStr(1, Text, ErrStr, vbTextCompare)
@@ -105,6 +107,7 @@ ErrHandler:
         While CurrPoint > 0
             ErrStr = Chr(10)
             Prevpoint = InStr(CurrPoint + 1, Text, ErrStr, vbTextCompare)
+            If Prevpoint = 0 Then Prevpoint = Len(Text) + 1
             Text = Mid(Text, 1, CurrPoint - 1) & Mid(Text, Prevpoint)
             ErrStr = "//"
             CurrPoint = InStr(1, Text, ErrStr, vbTextCompare)

@@ -129,6 +129,7 @@ Partial Module WizardUtil
         ' The help context ID travels to the dialog through Tag.
         newForm.Tag = HelpContextID
         newForm.ShowDialog()
+        newForm.Dispose()
     End Sub
     Public Sub InvokeFormVar(ByVal Title As String, ByVal Target As KINPROCLib.VarColl, ByVal HelpContextID As Short)
         Dim newForm As New FrmEditVar
@@ -136,6 +137,7 @@ Partial Module WizardUtil
         newForm.Text = Title
         newForm.Tag = HelpContextID
         newForm.ShowDialog()
+        newForm.Dispose()
     End Sub
     Public Sub InvokeFormStruct(ByVal Title As String, ByVal Target As KINPROCLib.VarColl, ByVal HelpContextID As Short)
         Dim newForm As New FrmEditStruct
@@ -143,6 +145,7 @@ Partial Module WizardUtil
         newForm.Text = Title
         newForm.Tag = HelpContextID
         newForm.ShowDialog()
+        newForm.Dispose()
     End Sub
 
     ''' <summary>

@@ -46,8 +46,8 @@ Friend Class FrmCompile
 		' Short caps the loop count at 32767 classes.
 		Dim Index As Short
 		Dim MTypeName As String
-		' Only error 16389 gets a message below. Any other error number ends the sub with no
-		' message.
+		' Error 16389 points to the Simulation Messages window below; any other error shows its
+		' description.
 		On Error GoTo ErrHandler
 		
 		'compile the big "super" models.
@@ -113,6 +113,8 @@ ErrHandler:
 				MsgBox(MsgString, MsgBoxStyle.Critical, "Compiling Kinetic Module")
 				Exit Sub
 			Case Else
+				MsgString = "Error in compiling """ & MTypeName & """" & Chr(13) & Chr(10) & Err.Description
+				MsgBox(MsgString, MsgBoxStyle.Critical, "Compiling Kinetic Module")
 		End Select
 	End Sub
 	

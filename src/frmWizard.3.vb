@@ -144,6 +144,7 @@ Partial Friend Class frmWizard
         ConfirmForm = New frmConfirm()
         ConfirmForm.SetObj(Name, TemplateSucceed, TemplateFail, TemplateFailText)
         ConfirmForm.ShowDialog()
+        ConfirmForm.Dispose()
     End Sub
 
     Private Sub SetStep(ByVal nStep As Short)

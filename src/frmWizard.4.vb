@@ -23,7 +23,7 @@ Partial Friend Class frmWizard
         strModelName = strModelName.ToUpper
         If strBadName = strModelName Then
             MsgBox("""Model"" is reserved name by ACM. Please choose another Module ID.", MsgBoxStyle.OkOnly, "Reactions model wizard")
-            Cancel = False
+            Cancel = True
             eventArgs.Cancel = Cancel
             Exit Sub
         End If
@@ -34,7 +34,7 @@ Partial Friend Class frmWizard
         TxtID.Text = Replace(TxtID.Text, " ", "")
         If TxtID.Text = "" Then
             MsgBox("Module ID has to be provided.", MsgBoxStyle.OkOnly, "Reactions model wizard")
-            Cancel = False
+            Cancel = True
             eventArgs.Cancel = Cancel
             Exit Sub
         End If
@@ -45,14 +45,14 @@ Partial Friend Class frmWizard
             MsgBox("ID can not be longer than 12 characters.", MsgBoxStyle.OkOnly, "Reactions model wizard")
             TxtID.SelectionStart = 0
             TxtID.SelectionLength = Len(TxtID.Text)
-            Cancel = False
+            Cancel = True
             eventArgs.Cancel = Cancel
             Exit Sub
         ElseIf IsNumeric(TxtID.Text.Substring(0, 1)) Or TxtID.Text.Substring(0, 1) = "_" Then
             MsgBox("Name should start with an alphabetic character.", MsgBoxStyle.OkOnly, "Reactions model wizard")
             TxtID.SelectionStart = 0
             TxtID.SelectionLength = Len(TxtID.Text)
-            Cancel = False
+            Cancel = True
             eventArgs.Cancel = Cancel
             Exit Sub
         End If
@@ -70,7 +70,7 @@ Partial Friend Class frmWizard
             TxtID.SelectionLength = Len(TxtID.Text)
             s = "Reactions Model """ & TxtID.Text & """ may already exist. " & "(Structure """ & sStructName & """ already exists.)" & Chr(13) & Chr(10) & "Please enter another ID."
             MsgBox(s, MsgBoxStyle.OkOnly, "Reactions model wizard")
-            Cancel = False
+            Cancel = True
             eventArgs.Cancel = Cancel
             Exit Sub
         End If

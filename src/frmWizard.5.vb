@@ -108,9 +108,9 @@ Partial Friend Class frmWizard
     End Function
 
 	Private Sub CboClass_0_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CboClass_0.SelectedIndexChanged
-        strCls0Selected = CboClass_0.SelectedItem
 		' A blank selection leaves the previously selected class and its counts in place.
-		If strCls0Selected.Trim = String.Empty Then Exit Sub
+		If CStr(CboClass_0.SelectedItem).Trim = String.Empty Then Exit Sub
+        strCls0Selected = CboClass_0.SelectedItem
 		
 		' The five count boxes are loaded from the stored collections, so the spinners show what
 		' the class already declares.
@@ -283,8 +283,8 @@ Partial Friend Class frmWizard
 	Private Sub CboClass_1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CboClass_1.SelectedIndexChanged
         ' Loading the reaction counts mirrors the class loading above, but it reads the NDRxn and
         ' DistRxn collections of the same KinCls object.
+		If CStr(CboClass_1.SelectedItem).Trim = String.Empty Then Exit Sub
         strCls1Selected = CboClass_1.SelectedItem
-		If strCls1Selected.Trim = String.Empty Then Exit Sub
 		
 		objKinCls1 = MyKinModule.KinCls.Item(strCls1Selected)
 		

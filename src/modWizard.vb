@@ -145,7 +145,7 @@ ByVal sReplacement2 As String) As String
         ' new button starts a group when that control starts one and the control before it does
         ' not.
         ControlPos = Bar.Controls.Count - 1
-        If Bar.Controls(ControlPos).BeginGroup And Not Bar.Controls(ControlPos - 1).BeginGroup Then
+        If ControlPos > 1 AndAlso Bar.Controls(ControlPos).BeginGroup AndAlso Not Bar.Controls(ControlPos - 1).BeginGroup Then
             Button.BeginGroup = True
         End If
 

@@ -71,6 +71,23 @@ Imports KINPROCLib
         Assert.That(Help, [Is].EqualTo("ShowContextHelp ACMLibRef 225" & Environment.NewLine))
     End Sub
 
+    <Test> Public Sub NameDialogRenamesTheClassesOfAClassList()
+        Dim M As New KinModule
+        WizardUtil.InitKinClass(M, 2)
+        M.KinCls(1).Name = "Cat"
+        M.KinCls(2).Name = "Hom"
+        Using Driver As New DialogDriver(
+            Sub()
+                Dim D As FrmEditName = DialogDriver.Find(Of FrmEditName)()
+                DialogDriver.TypeInto(D.grdLib, 1, "Name", "Het")
+                D.CommandOK1.PerformClick()
+            End Sub)
+            WizardUtil.InvokeFormEditName("Reaction classes", M.KinCls, 221)
+            Assert.That(Driver.Messages, [Is].Empty)
+        End Using
+        Assert.That({M.KinCls.Count, M.KinCls(1).Name, M.KinCls(2).Name}, [Is].EqualTo({CObj(2), "Cat", "Het"}))
+    End Sub
+
     <Test> Public Sub CellRulesRefuseBadEditsAndPutTheOldValueBack()
         Dim Vars As VarColl = TwoVars()
         Dim Kept As New List(Of String)

@@ -89,12 +89,16 @@ Imports KINPROCLib
         StringAssert.StartsWith("Reactions model: Kin1" & vbLf & "Templates generated:", Confirmation)
         StringAssert.Contains("   CatClsND" & vbCrLf, Confirmation)
         StringAssert.EndsWith("   Kin1RxnModel" & vbCrLf, Confirmation)
+        ' Keq = Exp(LnKeq) only in the rigorous branch: the correlation branch has its own capped Keq.
+        Dim CalcKeq As String = File.ReadAllText(Path.Combine(Folder, "Kin1.Builtin", "Kin1CalcKeq.txt"))
+        Assert.That(CalcKeq.IndexOf("Keq(iRxn) = Exp(LnKeq(iRxn));"), [Is].GreaterThan(CalcKeq.IndexOf("Rigorous")).And.LessThan(CalcKeq.LastIndexOf("   EndIf")))
+        StringAssert.Contains("DrvForceTerm(iRxn) = (1.0/DrvScale)*DFC*PRODUCT", File.ReadAllText(Path.Combine(Folder, "Kin1.Builtin", "Kin1GLHHWRxnRate.txt")))
     End Sub
 
     <Test> Public Sub ModuleIDChecksRefuseBadAndTakenIDs()
         AddType("TakenClsParamUnion")
         Dim W As frmWizard = Nothing
-        Dim FocusAfterTaken As String = Nothing
+        Dim Focus As New List(Of String)
         Dim NameShown As New List(Of String)
         Dim Taken As String = Nothing
         Using Driver As New DialogDriver(
@@ -106,16 +110,16 @@ Imports KINPROCLib
                 Taken = String.Concat("aZ9_- .(".Where(Function(c) DialogDriver.Takes(W.TxtID, c)))
                 W.TxtID.Text = "Model"
                 DialogDriver.Press(W.TxtID, Keys.Enter)
-                For Each BadID As String In {" ", "ABCDEFGHIJKLM", "1Kin", "_Kin"}
+                For Each BadID As String In {" ", "ABCDEFGHIJKLM", "1Kin", "_Kin", "Taken"}
                     EnterID(W, BadID)
+                    Focus.Add(W.ActiveControl.Name)
                 Next
-                EnterID(W, "Taken")
-                FocusAfterTaken = W.ActiveControl.Name
                 EnterID(W, "Kin2")
                 W.btnNext.PerformClick()
                 W.btnBack.PerformClick()
                 NameShown.Add(W.TxtID.Text)
                 EnterID(W, "Model")
+                Focus.Add(W.ActiveControl.Name)
                 W.btnNext.PerformClick()
                 W.btnBack.PerformClick()
                 NameShown.Add(W.TxtID.Text)
@@ -132,7 +136,7 @@ Imports KINPROCLib
                 """Model"" is reserved name by ACM. Please choose another Module ID."}))
         End Using
         Assert.That(Taken, [Is].EqualTo("aZ9_"))
-        Assert.That(FocusAfterTaken, [Is].EqualTo("TxtID"))
+        Assert.That(Focus, [Is].EqualTo(Enumerable.Repeat("TxtID", 6)))
         Assert.That(NameShown, [Is].EqualTo({"Kin2", "Kin2"}))
     End Sub
 
