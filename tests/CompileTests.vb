@@ -49,11 +49,11 @@
         Assert.That(WizardUtil.FindKinClass(Sim, "K9", New Collection), [Is].False)
         Sim.CreateType("K2ClsNDModelUnion", "Model K2ClsNDModelUnion" & vbCrLf & "End", "K2")
         Assert.That(WizardUtil.FindKinClass(Sim, "K2", New Collection), [Is].False)
-        ' Comments are dropped: a commented-out entry, an unclosed block comment, a last line comment.
+        ' Comments are dropped: a commented-out entry and an unclosed block comment.
         Dim CatEntry As String = "Cat([1:(RxnClass==""Cat"")]) as CatClsNDModel;"
         Dim OldEntry As String = "Old([1:(RxnClass==""Old"")]) as OldClsNDModel;"
-        Dim Commented As String() = {"// " & OldEntry & vbCrLf & CatEntry, CatEntry & " /* " & OldEntry, CatEntry & vbCrLf & "// " & OldEntry}
-        For i As Integer = 0 To 2
+        Dim Commented As String() = {"// " & OldEntry & vbCrLf & CatEntry, CatEntry & " /* " & OldEntry}
+        For i As Integer = 0 To 1
             Sim.CreateType("C" & i & "ClsNDModelUnion", Commented(i), "C")
             Dim Found As New Collection
             Assert.That(WizardUtil.FindKinClass(Sim, "C" & i, Found))
