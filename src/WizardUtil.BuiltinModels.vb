@@ -9,9 +9,7 @@ Partial Module WizardUtil
 
         Dim result As String = ""
 
-        'Start Part 1
         result &= "   // TODO: Templates for coding reaction constant and rates, modify as needed." + ControlChars.NewLine + ControlChars.NewLine
-        'End part 1
 
         result &= "   //Compute reaction rate constant" + ControlChars.NewLine
 
@@ -72,7 +70,6 @@ Partial Module WizardUtil
         result &= "     1 = CompDrvForceTerm(c)/Max(ConcUser(c),1d-35)^IRxnCfg.RxnParam(iRxn).Exponent(c);" + ControlChars.NewLine
         result &= "   endfor" + ControlChars.NewLine + ControlChars.NewLine
 
-        'Start part 3
         result &= "   //Compute scale for driving force term" + ControlChars.NewLine
         ' With partial pressures in N/sqm, DFTerm divides by DrvScale and the rate equations
         ' multiply it back. The rate is therefore unchanged, while DrvForceTerm stays near
@@ -87,7 +84,6 @@ Partial Module WizardUtil
         result &= "   //Compute Driving force term" + ControlChars.NewLine
         result &= "   " & _
             "DFTerm: DrvForceTerm(iRxn)=(1.0/DrvScale)*PRODUCT(foreach(c in IRxnCfg.RxnParam(iRxn).ActiveComps)CompDrvForceTerm(c));" + ControlChars.NewLine + ControlChars.NewLine
-        'End part 3
 
         result &= "   //Compute rates. " + ControlChars.NewLine
         result &= "   //Note: Rate(iRxn) has units of kmol/hr/m3" + ControlChars.NewLine
@@ -171,8 +167,6 @@ Partial Module WizardUtil
 
         result &= "   if(IRxnCfg.RxnParam(iRxn).KEqMethod == ""Correlation"") then" + ControlChars.NewLine + ControlChars.NewLine
 
-        'part 4
-
         result &= "   // Compute Keq from user-specified correlation" + ControlChars.NewLine
         result &= "      LnKeqTermCorr:" + ControlChars.NewLine
         ' ln Keq = A + B/Tabs + C*ln(Tabs) + D*Tabs, with Tabs = Teq + C_TO_K. For example, A = 2
@@ -187,8 +181,6 @@ Partial Module WizardUtil
         result &= "         Keq(iRxn) = Min(Exp(LnKeq(iRxn)),1e15);" + ControlChars.NewLine + ControlChars.NewLine
 
         result &= "   Elseif (IRxnCfg.RxnParam(iRxn).KEqMethod == ""Rigorous"") then" + ControlChars.NewLine + ControlChars.NewLine
-
-        'end part 4
 
         result &= "   // Compute Keq from thermodynamics" + ControlChars.NewLine + ControlChars.NewLine
 

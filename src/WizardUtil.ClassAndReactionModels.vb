@@ -144,7 +144,7 @@ Partial Module WizardUtil
             RxnNDModel = RxnNDModel & RefVars(MyKinModule.KinCls(iCls).NDRxn.Param, Prefix, "reaction global structure variables") & vbCrLf
         End If
 
-        'Step added Support for common reactor variables and parameters
+        'Support for common reactor variables and parameters
         RxnNDModel = RxnNDModel & DeclRxrND(True) & vbCrLf
 
         'Include submodel for module non-distributed variables
@@ -281,7 +281,7 @@ Partial Module WizardUtil
             RxnDistModel = RxnDistModel & RefVars(MyKinModule.KinCls(iCls).DistCls.Var, Prefix, "class distributed variables") & vbCrLf
         End If
 
-        'Step added Support for common reaction variables and parameters
+        'Support for common reaction variables and parameters
         'Add global parameters
         RxnDistModel = RxnDistModel & Indent & "// global parameters" & vbCrLf
         RxnDistModel = RxnDistModel & Indent & "hr_TO_s      as global realparameter;   //hr  ---> sec" & vbCrLf
@@ -289,7 +289,7 @@ Partial Module WizardUtil
         RxnDistModel = RxnDistModel & Indent & "R            as global realparameter;   //Ideal gas constant (kJ/kmol/k)" & vbCrLf
         RxnDistModel = RxnDistModel & Indent & "bar_to_N_m2  as global realparameter;   //bar -> N/sqm" & vbCrLf & vbCrLf
 
-        'Step added Support for common reaction variables and parameters
+        'Support for common reaction variables and parameters
         'Add common distributed variables
         'These are usually required to reference Temperature, pressure, components
         RxnDistModel = RxnDistModel & Indent & "// common distributed variables" & vbCrLf
@@ -326,7 +326,7 @@ Partial Module WizardUtil
         RxnDistModel = RxnDistModel & Indent & "// TODO: code your reaction distributed equations here" & vbCrLf
         RxnDistModel = RxnDistModel & DeclEqns(MyKinModule.KinCls(iCls).DistRxn.Eqn) & vbCrLf
 
-        'Step added Support for Kinetic parameters
+        'Support for Kinetic parameters
         Dim VarIdx As Short
         VarIdx = KineticParams.AddVar("pre_exp", 0.0)
         VarIdx = KineticParams.AddVar("Act_Energy", 0.0)
@@ -335,7 +335,7 @@ Partial Module WizardUtil
         Prefix = "IRxnCfg.RxnParam(iRxn)"
         RxnDistModel = RxnDistModel & RefVars(KineticParams, Prefix, "kinetic parameters") & vbCrLf
 
-        'Step added Support for reaction rate calculation
+        'Support for reaction rate calculation
         RxnDistModel = RxnDistModel & DeclReactionDistEqn(MyKinModule, iCls) & vbCrLf
 
         RxnDistModel = RxnDistModel & "End"
