@@ -25,19 +25,19 @@ Friend Class FrmEditVar
 		bInitial = False
 	End Sub
 	Private Sub InitialTable()
-		Dim KeyCol As DataColumn
+		Dim Column As DataColumn
 		Dim colcoll As Collection = New Collection
 
-        KeyCol = New DataColumn("Key", GetType(System.Int32))
-        colcoll.Add(KeyCol)
-		KeyCol = New DataColumn("Index", GetType(System.Int32))
-		colcoll.Add(KeyCol)
-		KeyCol = New DataColumn("Name", GetType(System.String))
-		colcoll.Add(KeyCol)
-		KeyCol = New DataColumn("Initial Value", GetType(System.String))
-		colcoll.Add(KeyCol)
-		KeyCol = New DataColumn("Spec", GetType(System.String))
-		colcoll.Add(KeyCol)
+        Column = New DataColumn("Key", GetType(System.Int32))
+        colcoll.Add(Column)
+		Column = New DataColumn("Index", GetType(System.Int32))
+		colcoll.Add(Column)
+		Column = New DataColumn("Name", GetType(System.String))
+		colcoll.Add(Column)
+		Column = New DataColumn("Initial Value", GetType(System.String))
+		colcoll.Add(Column)
+		Column = New DataColumn("Spec", GetType(System.String))
+		colcoll.Add(Column)
 
         CreateTableColumns(LibTable, colcoll)
         SetPrimaryKey("Key", LibTable)
@@ -105,23 +105,23 @@ Friend Class FrmEditVar
         If bInitial = True Then
             Exit Sub
         End If
-		Dim Val As String
-		Dim row As Integer
+		Dim sValue As String
+		Dim RowIndex As Integer
 
         ' Spaces are stripped before validation, so "1 000" is checked as "1000". Row is 1-based
         ' to match the Target items.
-        Val = e.Cell.Text.Replace(" ", "")
-		Row = e.Cell.Row.Index + 1
+        sValue = e.Cell.Text.Replace(" ", "")
+		RowIndex = e.Cell.Row.Index + 1
 		' Column 2 is Name and column 3 is Initial Value. Spec needs no check because its
 		' drop-down list only allows Free or Fixed.
 		If e.Cell.Column.Index = 2 Then
-			If CheckValidationCol2(Val, Row, grdLib) = False Then
+			If CheckValidationCol2(sValue, RowIndex, grdLib) = False Then
                 bInitial = True
                 e.Cell.Value = e.Cell.OriginalValue
                 bInitial = False
 			End If
 		ElseIf e.Cell.Column.Index = 3 Then
-            If CheckValidationCol3(Val, Row, grdLib) = False Then
+            If CheckValidationCol3(sValue, RowIndex, grdLib) = False Then
                 bInitial = True
                 e.Cell.Value = e.Cell.OriginalValue
                 bInitial = False

@@ -472,29 +472,29 @@ Partial Module WizardUtil
         Next
 
     End Function
-    Function RefVars(ByVal Vars As KINPROCLib.VarColl, ByVal Prefix As String, ByVal VarType_Renamed As String) As String
+    Function RefVars(ByVal Vars As KINPROCLib.VarColl, ByVal Prefix As String, ByVal VarDescription As String) As String
         Dim Idx, NumSpaces, TotalSpaces As Short
         Dim blank As String
 
         'get the max length of the variable name
-        TotalSpaces = VB.Len(VarType_Renamed)
+        TotalSpaces = VB.Len(VarDescription)
         For Idx = 1 To Vars.Count
             If VB.Len(Vars(Idx).Name) > TotalSpaces Then
                 TotalSpaces = VB.Len(Vars(Idx).Name)
             End If
         Next
 
-        TotalSpaces = 3 + TotalSpaces - VB.Len(VarType_Renamed)
+        TotalSpaces = 3 + TotalSpaces - VB.Len(VarDescription)
         RefVars = ""
-        RefVars = RefVars & Indent & "//To reference " & VarType_Renamed & ":" & VB.Space(TotalSpaces) & "Uses:" & vbCrLf
+        RefVars = RefVars & Indent & "//To reference " & VarDescription & ":" & VB.Space(TotalSpaces) & "Uses:" & vbCrLf
         If (Vars.Count = 0) Then
             blank = "Var"
-            NumSpaces = VB.Len(VarType_Renamed) + TotalSpaces + 1 - VB.Len(blank)
+            NumSpaces = VB.Len(VarDescription) + TotalSpaces + 1 - VB.Len(blank)
 
             RefVars = RefVars & Indent & "//" & VB.Space(13) & blank & VB.Space(NumSpaces) & Prefix & "." & blank & vbCrLf
         Else
             For Idx = 1 To Vars.Count
-                NumSpaces = VB.Len(VarType_Renamed) + TotalSpaces + 1 - VB.Len(Vars(Idx).Name)
+                NumSpaces = VB.Len(VarDescription) + TotalSpaces + 1 - VB.Len(Vars(Idx).Name)
                 RefVars = RefVars & Indent & "//" & VB.Space(13) & Vars(Idx).Name & VB.Space(NumSpaces) & Prefix & "." & Vars(Idx).Name & vbCrLf
             Next
         End If

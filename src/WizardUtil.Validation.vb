@@ -15,7 +15,7 @@ Partial Module WizardUtil
         Dim PrevStart As Short
         Dim PrevEnd As Short
         Dim FoundClass As Boolean
-        Dim ErrStr As String
+        Dim Marker As String
         Dim strKinclsName As String
         FoundClass = True
         strModelText = ModuleID & "ClsNDModelUnion"
@@ -34,9 +34,9 @@ Partial Module WizardUtil
         Do While Len(strModelText) > 1
 
             ' Each class entry opens with this marker once spaces are gone.
-            ErrStr = "([1:(RxnClass==" 'strat found kin. class
+            Marker = "([1:(RxnClass==" 'strat found kin. class
 
-            PrevStart = InStr(1, strModelText, ErrStr, vbTextCompare)
+            PrevStart = InStr(1, strModelText, Marker, vbTextCompare)
 
             ' This is the normal exit: the decision rests on KinClass.Count, so classes already in
             ' the collection when it was passed in count as found.
@@ -50,9 +50,9 @@ Partial Module WizardUtil
                 Exit Function
             End If
 
-            PrevStart = PrevStart + Len(ErrStr) 'go to the end of ErrStr
-            ErrStr = ")]" 'next find end of Kin. Class
-            PrevEnd = InStr(PrevStart, strModelText, ErrStr, vbTextCompare)
+            PrevStart = PrevStart + Len(Marker) 'go to the end of Marker
+            Marker = ")]" 'next find end of Kin. Class
+            PrevEnd = InStr(PrevStart, strModelText, Marker, vbTextCompare)
             ' Drops the first and last character between the markers. For "Foo" in quotes, PrevEnd
             ' - PrevStart is 5 and the length is 3, which gives Foo.
             strKinclsName = Mid(strModelText, PrevStart + 1, PrevEnd - PrevStart - 2)
@@ -73,44 +73,44 @@ ErrHandler:
         End Select
         Resume Next
     End Function
-    Private Function ExtractStr(ByVal Str_Renamed, ByVal Text)
+    Private Function ExtractStr(ByVal Quoted, ByVal Text)
         Dim PrevStart As Short
         Dim PrevEnd As Short
-        Dim ErrStr As String
-        ErrStr = Chr(34)
-        PrevStart = InStr(1, Text, ErrStr, vbTextCompare)
-        PrevEnd = InStr(PrevStart + 1, Text, ErrStr, vbTextCompare)
-        Str_Renamed = Mid(Text, PrevStart + 1, PrevEnd - PrevStart - 1)
+        Dim Marker As String
+        Marker = Chr(34)
+        PrevStart = InStr(1, Text, Marker, vbTextCompare)
+        PrevEnd = InStr(PrevStart + 1, Text, Marker, vbTextCompare)
+        Quoted = Mid(Text, PrevStart + 1, PrevEnd - PrevStart - 1)
         Text = Mid(Text, PrevEnd + 1, Len(Text) - PrevEnd)
     End Function
     Public Sub RemoveComment(ByRef Text)
-        Dim ErrStr As String
+        Dim Marker As String
         Dim CurrPoint As Short
         Dim Prevpoint As Short
 
-        ErrStr = "/*"
-        CurrPoint = InStr(1, Text, ErrStr, vbTextCompare)
+        Marker = "/*"
+        CurrPoint = InStr(1, Text, Marker, vbTextCompare)
 
         While CurrPoint > 0
-            ErrStr = "*/"
-            Prevpoint = InStr(CurrPoint + 1, Text, ErrStr, vbTextCompare) + 2
+            Marker = "*/"
+            Prevpoint = InStr(CurrPoint + 1, Text, Marker, vbTextCompare) + 2
             ' An unclosed comment runs to the end of the text.
             If Prevpoint = 2 Then Prevpoint = Len(Text) + 1
             Text = Mid(Text, 1, CurrPoint - 1) & Mid(Text, Prevpoint)
-            ErrStr = "/*"
-            CurrPoint = InStr(1, Text, ErrStr, vbTextCompare)
+            Marker = "/*"
+            CurrPoint = InStr(1, Text, Marker, vbTextCompare)
         End While
 
-        ErrStr = "//"
-        CurrPoint = InStr(1, Text, ErrStr, vbTextCompare)
+        Marker = "//"
+        CurrPoint = InStr(1, Text, Marker, vbTextCompare)
 
         While CurrPoint > 0
-            ErrStr = Chr(10)
-            Prevpoint = InStr(CurrPoint + 1, Text, ErrStr, vbTextCompare)
+            Marker = Chr(10)
+            Prevpoint = InStr(CurrPoint + 1, Text, Marker, vbTextCompare)
             If Prevpoint = 0 Then Prevpoint = Len(Text) + 1
             Text = Mid(Text, 1, CurrPoint - 1) & Mid(Text, Prevpoint)
-            ErrStr = "//"
-            CurrPoint = InStr(1, Text, ErrStr, vbTextCompare)
+            Marker = "//"
+            CurrPoint = InStr(1, Text, Marker, vbTextCompare)
         End While
 
     End Sub
@@ -120,14 +120,14 @@ ErrHandler:
     ''' only the module-level models.
     ''' </summary>
     Public Function ValidModule(ByVal ACMSim As AspenModelerSimulation, ByVal ModuleID As String, ByVal KinClass As Collection) As Boolean
-        Dim strKinclsName As String
+        Dim strMsg As String
         Dim i As Short
         Dim strModelName As String
 
         ValidModule = True
         If ModuleID = "" Then
-            strKinclsName = "Module ID has to be provided.  Default is " & Chr(34) & "ART" & Chr(34) & "."
-            MsgBox(strKinclsName, MsgBoxStyle.OkOnly, "Reactions model wizard")
+            strMsg = "Module ID has to be provided.  Default is " & Chr(34) & "ART" & Chr(34) & "."
+            MsgBox(strMsg, MsgBoxStyle.OkOnly, "Reactions model wizard")
             ValidModule = False
             Exit Function
         End If
@@ -135,43 +135,43 @@ ErrHandler:
 
         strModelName = ModuleID & "ModNDModel"
         If Not CheckModelExist(ACMSim, strModelName) Then
-            strKinclsName = "Kinetic Module " & Chr(34) & ModuleID & Chr(34) & " may not exist yet. (Can not find model " & Chr(34) & strModelName & Chr(34) & ".)" & vbCrLf & "Please enter another ID."
-            MsgBox(strKinclsName, MsgBoxStyle.OkOnly, "Reactions model wizard")
+            strMsg = "Kinetic Module " & Chr(34) & ModuleID & Chr(34) & " may not exist yet. (Can not find model " & Chr(34) & strModelName & Chr(34) & ".)" & vbCrLf & "Please enter another ID."
+            MsgBox(strMsg, MsgBoxStyle.OkOnly, "Reactions model wizard")
             ValidModule = False
             Exit Function
         End If
         strModelName = ModuleID & "ModDistModel"
         If Not CheckModelExist(ACMSim, strModelName) Then
-            strKinclsName = "Kinetic Module " & Chr(34) & ModuleID & Chr(34) & " may not exist yet. (Can not find model " & Chr(34) & strModelName & Chr(34) & ".)" & vbCrLf & "Please enter another ID."
-            MsgBox(strKinclsName, MsgBoxStyle.OkOnly, "Reactions model wizard")
+            strMsg = "Kinetic Module " & Chr(34) & ModuleID & Chr(34) & " may not exist yet. (Can not find model " & Chr(34) & strModelName & Chr(34) & ".)" & vbCrLf & "Please enter another ID."
+            MsgBox(strMsg, MsgBoxStyle.OkOnly, "Reactions model wizard")
             ValidModule = False
             Exit Function
         End If
         strModelName = ModuleID & "ClsNDModelUnion"
         If Not CheckModelExist(ACMSim, strModelName) Then
-            strKinclsName = "Kinetic Module " & Chr(34) & ModuleID & Chr(34) & " may not exist yet. (Can not find model " & Chr(34) & strModelName & Chr(34) & ".)" & vbCrLf & "Please enter another ID."
-            MsgBox(strKinclsName, MsgBoxStyle.OkOnly, "Reactions model wizard")
+            strMsg = "Kinetic Module " & Chr(34) & ModuleID & Chr(34) & " may not exist yet. (Can not find model " & Chr(34) & strModelName & Chr(34) & ".)" & vbCrLf & "Please enter another ID."
+            MsgBox(strMsg, MsgBoxStyle.OkOnly, "Reactions model wizard")
             ValidModule = False
             Exit Function
         End If
         strModelName = ModuleID & "ClsDistModelUnion"
         If Not CheckModelExist(ACMSim, strModelName) Then
-            strKinclsName = "Kinetic Module " & Chr(34) & ModuleID & Chr(34) & " may not exist yet. (Can not find model " & Chr(34) & strModelName & Chr(34) & ".)" & vbCrLf & "Please enter another ID."
-            MsgBox(strKinclsName, MsgBoxStyle.OkOnly, "Reactions model wizard")
+            strMsg = "Kinetic Module " & Chr(34) & ModuleID & Chr(34) & " may not exist yet. (Can not find model " & Chr(34) & strModelName & Chr(34) & ".)" & vbCrLf & "Please enter another ID."
+            MsgBox(strMsg, MsgBoxStyle.OkOnly, "Reactions model wizard")
             ValidModule = False
             Exit Function
         End If
         strModelName = ModuleID & "RxnNDModelUnion"
         If Not CheckModelExist(ACMSim, strModelName) Then
-            strKinclsName = "Kinetic Module " & Chr(34) & ModuleID & Chr(34) & " may not exist yet. (Can not find model " & Chr(34) & strModelName & Chr(34) & ".)" & vbCrLf & "Please enter another ID."
-            MsgBox(strKinclsName, MsgBoxStyle.OkOnly, "Reactions model wizard")
+            strMsg = "Kinetic Module " & Chr(34) & ModuleID & Chr(34) & " may not exist yet. (Can not find model " & Chr(34) & strModelName & Chr(34) & ".)" & vbCrLf & "Please enter another ID."
+            MsgBox(strMsg, MsgBoxStyle.OkOnly, "Reactions model wizard")
             ValidModule = False
             Exit Function
         End If
         strModelName = ModuleID & "RxnDistModelUnion"
         If Not CheckModelExist(ACMSim, strModelName) Then
-            strKinclsName = "Kinetic Module " & Chr(34) & ModuleID & Chr(34) & " may not exist yet. (Can not find model " & Chr(34) & strModelName & Chr(34) & ".)" & vbCrLf & "Please enter another ID."
-            MsgBox(strKinclsName, MsgBoxStyle.OkOnly, "Reactions model wizard")
+            strMsg = "Kinetic Module " & Chr(34) & ModuleID & Chr(34) & " may not exist yet. (Can not find model " & Chr(34) & strModelName & Chr(34) & ".)" & vbCrLf & "Please enter another ID."
+            MsgBox(strMsg, MsgBoxStyle.OkOnly, "Reactions model wizard")
             ValidModule = False
             Exit Function
         End If
@@ -182,8 +182,8 @@ ErrHandler:
             strModelName = ModuleID & "RxnCfgModel"
         End If
         If Not CheckModelExist(ACMSim, strModelName) Then
-            strKinclsName = "Kinetic Module " & Chr(34) & ModuleID & Chr(34) & " may not exist yet. (Can not find model " & Chr(34) & strModelName & Chr(34) & ".)" & vbCrLf & "Please enter another ID."
-            MsgBox(strKinclsName, MsgBoxStyle.OkOnly, "Reactions model wizard")
+            strMsg = "Kinetic Module " & Chr(34) & ModuleID & Chr(34) & " may not exist yet. (Can not find model " & Chr(34) & strModelName & Chr(34) & ".)" & vbCrLf & "Please enter another ID."
+            MsgBox(strMsg, MsgBoxStyle.OkOnly, "Reactions model wizard")
             ValidModule = False
             Exit Function
         End If
@@ -193,8 +193,8 @@ ErrHandler:
             strModelName = ModuleID & "RxnModel"
         End If
         If Not CheckModelExist(ACMSim, strModelName) Then
-            strKinclsName = "Kinetic Module " & Chr(34) & ModuleID & Chr(34) & " may not exist yet. (Can not find model " & Chr(34) & strModelName & Chr(34) & ".)" & vbCrLf & "Please enter another ID."
-            MsgBox(strKinclsName, MsgBoxStyle.OkOnly, "Reactions model wizard")
+            strMsg = "Kinetic Module " & Chr(34) & ModuleID & Chr(34) & " may not exist yet. (Can not find model " & Chr(34) & strModelName & Chr(34) & ".)" & vbCrLf & "Please enter another ID."
+            MsgBox(strMsg, MsgBoxStyle.OkOnly, "Reactions model wizard")
             ValidModule = False
             Exit Function
         End If
@@ -203,29 +203,29 @@ ErrHandler:
 
             strModelName = KinClass.Item(i) & "ClsNDModel"
             If Not CheckModelExist(ACMSim, strModelName) Then
-                strKinclsName = "Kinetic Module " & Chr(34) & ModuleID & Chr(34) & " is internally inconsistent. (Can not find model " & Chr(34) & strModelName & Chr(34) & ".)" & vbCrLf & "Please enter another ID."
-                MsgBox(strKinclsName, MsgBoxStyle.OkOnly, "Reactions model wizard")
+                strMsg = "Kinetic Module " & Chr(34) & ModuleID & Chr(34) & " is internally inconsistent. (Can not find model " & Chr(34) & strModelName & Chr(34) & ".)" & vbCrLf & "Please enter another ID."
+                MsgBox(strMsg, MsgBoxStyle.OkOnly, "Reactions model wizard")
                 ValidModule = False
                 Exit Function
             End If
             strModelName = KinClass.Item(i) & "ClsDistModel"
             If Not CheckModelExist(ACMSim, strModelName) Then
-                strKinclsName = "Kinetic Module " & Chr(34) & ModuleID & Chr(34) & " is internally inconsistent. (Can not find model " & Chr(34) & strModelName & Chr(34) & ".)" & vbCrLf & "Please enter another ID."
-                MsgBox(strKinclsName, MsgBoxStyle.OkOnly, "Reactions model wizard")
+                strMsg = "Kinetic Module " & Chr(34) & ModuleID & Chr(34) & " is internally inconsistent. (Can not find model " & Chr(34) & strModelName & Chr(34) & ".)" & vbCrLf & "Please enter another ID."
+                MsgBox(strMsg, MsgBoxStyle.OkOnly, "Reactions model wizard")
                 ValidModule = False
                 Exit Function
             End If
             strModelName = KinClass.Item(i) & "RxnNDModel"
             If Not CheckModelExist(ACMSim, strModelName) Then
-                strKinclsName = "Kinetic Module " & Chr(34) & ModuleID & Chr(34) & " is internally inconsistent. (Can not find model " & Chr(34) & strModelName & Chr(34) & ".)" & vbCrLf & "Please enter another ID."
-                MsgBox(strKinclsName, MsgBoxStyle.OkOnly, "Reactions model wizard")
+                strMsg = "Kinetic Module " & Chr(34) & ModuleID & Chr(34) & " is internally inconsistent. (Can not find model " & Chr(34) & strModelName & Chr(34) & ".)" & vbCrLf & "Please enter another ID."
+                MsgBox(strMsg, MsgBoxStyle.OkOnly, "Reactions model wizard")
                 ValidModule = False
                 Exit Function
             End If
             strModelName = KinClass.Item(i) & "RxnRateModel"
             If Not CheckModelExist(ACMSim, strModelName) Then
-                strKinclsName = "Kinetic Module " & Chr(34) & ModuleID & Chr(34) & " is internally inconsistent. (Can not find model " & Chr(34) & strModelName & Chr(34) & ".)" & vbCrLf & "Please enter another ID."
-                MsgBox(strKinclsName, MsgBoxStyle.OkOnly, "Reactions model wizard")
+                strMsg = "Kinetic Module " & Chr(34) & ModuleID & Chr(34) & " is internally inconsistent. (Can not find model " & Chr(34) & strModelName & Chr(34) & ".)" & vbCrLf & "Please enter another ID."
+                MsgBox(strMsg, MsgBoxStyle.OkOnly, "Reactions model wizard")
                 ValidModule = False
                 Exit Function
             End If

@@ -72,7 +72,7 @@ Partial Module WizardUtil
     ''' Resizes a variable collection to nvar entries, using the same 1-based trim-from-the-end rule
     ''' as InitKinClass.
     ''' </summary>
-    Public Sub InitVars(ByVal MyVars As KINPROCLib.VarColl, ByVal default_Renamed As String, ByVal nvar As Short)
+    Public Sub InitVars(ByVal MyVars As KINPROCLib.VarColl, ByVal NamePrefix As String, ByVal nvar As Short)
         Dim OldCount As Short
         Dim s, j, r As Short
         Dim MyVar As New KINPROCLib.Var
@@ -87,8 +87,8 @@ Partial Module WizardUtil
             For s = OldCount + 1 To nvar
                 MyVar = New KINPROCLib.Var
                 ' Numbering continues from the old count, so existing names stay unchanged. For
-                ' example, default_Renamed "Mod" growing from 3 to 5 adds "ModVar4" and "ModVar5".
-                MyVar.Name = default_Renamed & "Var" & CInt(s)
+                ' example, NamePrefix "Mod" growing from 3 to 5 adds "ModVar4" and "ModVar5".
+                MyVar.Name = NamePrefix & "Var" & CInt(s)
                 r = MyVars.Add(MyVar)
                 MyVar = Nothing
             Next s
@@ -99,7 +99,7 @@ Partial Module WizardUtil
     ''' Resizes an equation collection to nEqn strings. Each entry is the equation text itself, not
     ''' an object.
     ''' </summary>
-    Public Sub InitEqns(ByVal MyEqns As KINPROCLib.StrColl, ByVal default_Renamed As String, ByVal nEqn As Short)
+    Public Sub InitEqns(ByVal MyEqns As KINPROCLib.StrColl, ByVal NamePrefix As String, ByVal nEqn As Short)
         Dim OldCount As Short
         Dim s, j, r As Short
 
@@ -113,7 +113,7 @@ Partial Module WizardUtil
             For s = OldCount + 1 To nEqn
                 ' New placeholder equations are numbered like variables. For example, growing from
                 ' 1 to 2 with "Rxn" adds "RxnEqn2".
-                r = MyEqns.Add(default_Renamed & "Eqn" & CStr(s))
+                r = MyEqns.Add(NamePrefix & "Eqn" & CStr(s))
             Next s
         End If
     End Sub

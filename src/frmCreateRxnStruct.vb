@@ -24,7 +24,7 @@ Friend Class frmCreateRxnStruct
     Private Sub cmdOK_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdOK.Click
 
         Dim ActSON As Object
-        Dim Ocomps As Object
+        Dim oStruct As Object
         Dim item As Object
         Dim bStructCon As Boolean
         Dim bGlobStruct As Boolean
@@ -38,9 +38,9 @@ Friend Class frmCreateRxnStruct
         sRxnStructName = txtname.Text
 
 
-        Dim gallowedChars, xallowedChars, strChar As String
-        gallowedChars = "ABCDEFGHIJKLMNOPQRSTUVWXYZ0123456789_"
-        xallowedChars = "ABCDEFGHIJKLMNOPQRSTUVWXYZ"
+        Dim sAllowedChars, sFirstChars, strChar As String
+        sAllowedChars = "ABCDEFGHIJKLMNOPQRSTUVWXYZ0123456789_"
+        sFirstChars = "ABCDEFGHIJKLMNOPQRSTUVWXYZ"
         Dim i, j As Short
         ' An empty name does nothing and leaves the dialog open.
         If sRxnStructName <> "" Then
@@ -49,7 +49,7 @@ Friend Class frmCreateRxnStruct
             ' "Rxn_1" passes; "Rxn-1" is rejected.
             For i = 1 To j
                 strChar = Mid(sRxnStructName, i, 1)
-                lCharPos = CShort(InStr(1, gallowedChars, UCase(strChar), CompareMethod.Text))
+                lCharPos = CShort(InStr(1, sAllowedChars, UCase(strChar), CompareMethod.Text))
                 If lCharPos = 0 Then
                     MsgBox("Specified name is not valid", MsgBoxStyle.Exclamation, "Create Reaction Structure")
                     txtname.Text = ""
@@ -59,7 +59,7 @@ Friend Class frmCreateRxnStruct
             strChar = Mid(sRxnStructName, 1, 1)
 
             ' The first character must be a letter, so "1Rxn" and "_Rxn" are rejected.
-            lCharPos = CShort(InStr(1, xallowedChars, UCase(strChar), CompareMethod.Text))
+            lCharPos = CShort(InStr(1, sFirstChars, UCase(strChar), CompareMethod.Text))
             If lCharPos = 0 Then
                 MsgBox("Name should start with an alphabetical character.", MsgBoxStyle.Exclamation, "Create Reaction Structure")
                 txtname.Text = ""
@@ -69,18 +69,18 @@ Friend Class frmCreateRxnStruct
             For	Each item In ACMSim.Flowsheet.StructureContainers
                 If StrComp(CStr(item.Name), "Reactions", CompareMethod.Text) = 0 Then
                     bStructCon = True
-                    For	Each Ocomps In item.structures
+                    For	Each oStruct In item.structures
                         ' Names are compared ignoring case, so "rxn1" collides with an existing
                         ' "RXN1".
-                        If StrComp(CStr(Ocomps.Name), sRxnStructName, CompareMethod.Text) = 0 Then
+                        If StrComp(CStr(oStruct.Name), sRxnStructName, CompareMethod.Text) = 0 Then
                             bGlobStruct = True
                             Exit For
                         End If
-                    Next Ocomps
+                    Next oStruct
 
                     If bGlobStruct = False Then
                         ActSON = item.AddStructure("ARTRxnCfg", sRxnStructName)
-                        Ocomps = ActSON
+                        oStruct = ActSON
                         Dim cLaunchThisView As String
                         ' The view path assumes the container is named "Reactions".
                         cLaunchThisView = "Reactions." & sRxnStructName & ".Configure"
@@ -108,7 +108,7 @@ Friend Class frmCreateRxnStruct
 
 
                 ActSON = item.AddStructure("ARTRxnCfg", sRxnStructName)
-                Ocomps = ActSON
+                oStruct = ActSON
                 Dim cLaunchThisView As String
                 cLaunchThisView = "Reactions." & sRxnStructName & ".Configure"
                 ACMSim.Application.ActiveDocument.LaunchFormView(cLaunchThisView)

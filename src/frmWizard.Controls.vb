@@ -10,7 +10,7 @@ Partial Friend Class frmWizard
 	Inherits System.Windows.Forms.Form
 	
 	''' <summary>
-	''' Set once Form_Terminate_Renamed has run, so a second Dispose(True) call does not run the
+	''' Set once Form_Terminate has run, so a second Dispose(True) call does not run the
 	''' terminate logic again.
 	''' </summary>
 	Private formTerminated As Boolean ' Form_Terminate already called?
@@ -39,8 +39,8 @@ Partial Friend Class frmWizard
             If formTerminated = False Then
                 ' This runs before the designer components are disposed, so the terminate logic
                 ' can still use the form's controls and components.
-                Form_Terminate_Renamed()
-                ' The flag is set only after the call returns. If Form_Terminate_Renamed throws,
+                Form_Terminate()
+                ' The flag is set only after the call returns. If Form_Terminate throws,
                 ' the flag stays False, and the components and base disposal below are skipped for
                 ' this call.
                 formTerminated = True

@@ -243,7 +243,7 @@ Partial Friend Class frmWizard
     ''' Choosing no parent fixes the parent to "ART" and locks the box, so TxtParent always
     ''' holds a parent ID.
     ''' </summary>
-    Private Sub OptionNo1_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles rbtOptionNo.CheckedChanged
+    Private Sub rbtOptionNo_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles rbtOptionNo.CheckedChanged
         If eventSender.Checked Then
             lblParent.Enabled = False
             TxtParent.Text = "ART"
@@ -254,7 +254,7 @@ Partial Friend Class frmWizard
     ''' <summary>
     ''' The whole parent text is selected so that typing replaces it instead of adding to it.
     ''' </summary>
-    Private Sub OptionYes1_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles rbtOptionYes.CheckedChanged
+    Private Sub rbtOptionYes_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles rbtOptionYes.CheckedChanged
         If eventSender.Checked Then
             lblParent.Enabled = True
             TxtParent.Enabled = True
@@ -597,7 +597,7 @@ Partial Friend Class frmWizard
         Next i
     End Function
 
-    Private Sub grdLib_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles grdName.KeyDown
+    Private Sub grdName_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles grdName.KeyDown
         WizardUtil.ControlKeyDownEventOfGrid(grdName, e)
     End Sub
 

@@ -84,7 +84,7 @@ Partial Friend Class frmWizard
         Next i
     End Sub
 
-    Private Sub Form_Terminate_Renamed()
+    Private Sub Form_Terminate()
         MyKinModule = Nothing
         ACMSim = Nothing
         TemplateSucceed = Nothing
