@@ -327,11 +327,10 @@ Partial Module WizardUtil
         RxnDistModel = RxnDistModel & DeclEqns(MyKinModule.KinCls(iCls).DistRxn.Eqn) & vbCrLf
 
         'Support for Kinetic parameters
-        Dim VarIdx As Short
-        VarIdx = KineticParams.AddVar("pre_exp", 0.0)
-        VarIdx = KineticParams.AddVar("Act_Energy", 0.0)
-        VarIdx = KineticParams.AddVar("Temp_exp", 0.0)
-        VarIdx = KineticParams.AddVar("Tref", 0.0)
+        KineticParams.AddVar("pre_exp", 0.0)
+        KineticParams.AddVar("Act_Energy", 0.0)
+        KineticParams.AddVar("Temp_exp", 0.0)
+        KineticParams.AddVar("Tref", 0.0)
         Prefix = "IRxnCfg.RxnParam(iRxn)"
         RxnDistModel = RxnDistModel & RefVars(KineticParams, Prefix, "kinetic parameters") & vbCrLf
 
@@ -346,10 +345,7 @@ Partial Module WizardUtil
     Function GetGUID() As String
         'This function is used to give IDs (not names) to ARTRxnBaseModel
 
-        Dim VarStr1 As System.Guid
-
-        VarStr1 = System.Guid.NewGuid
-        GetGUID = VarStr1.ToString
+        GetGUID = System.Guid.NewGuid.ToString
 
     End Function
 

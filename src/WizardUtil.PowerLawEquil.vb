@@ -464,9 +464,8 @@ MyErrorHandler:
     ''' </summary>
     Public Function CheckModelExist(ByVal ACMSim As AspenModelerSimulation, ByVal Name As String) As Boolean
         CheckModelExist = True
-        Dim Src As String
         On Error GoTo MyErrorHandler
-        Src = ACMSim.GetModelText(Name)
+        ACMSim.GetModelText(Name)
         On Error GoTo 0
         Exit Function
 MyErrorHandler:

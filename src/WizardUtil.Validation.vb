@@ -199,7 +199,7 @@ ErrHandler:
             Exit Function
         End If
         ' Each kinetic class needs all four of its own models.
-        For i = 1 To CShort(KinClass.Count)
+        For i = 1 To KinClass.Count
 
             strModelName = KinClass.Item(i) & "ClsNDModel"
             If Not CheckModelExist(ACMSim, strModelName) Then
@@ -240,13 +240,9 @@ ErrHandler:
         Dim LenStr As Short
         Dim FoundOpen As Short
         Dim FoundClose As Short
-        Dim Flag As Boolean
-        Dim Str_Renamed As String
-        Dim Count As Short
         Dim RightStr As String
         Dim LeftStr As String
 
-        Flag = True
         ValidateVarName = True
 
         If InStr(Name, ")", vbBinaryCompare) = 0 And InStr(Name, "(", vbBinaryCompare) = 0 Then
@@ -260,12 +256,10 @@ ErrHandler:
 
         ' Rejects empty parentheses such as "x()", where FoundClose is 3 and FoundOpen + 2 is 4.
         If FoundClose < FoundOpen + 2 Then
-            Flag = False
             GoTo bad_name
         End If
 
         If Right(UCase(Name), 1) <> ")" Then
-            Flag = False
             GoTo bad_name
         End If
 
@@ -273,7 +267,6 @@ ErrHandler:
 
         LeftStr = Left(RightStr, FoundClose - FoundOpen - 1)
         If UCase(LeftStr) <> "COMPONENTLIST" And Not IsNumeric(LeftStr) Then
-            Flag = False
             GoTo bad_name
         End If
 
@@ -347,7 +340,7 @@ bad_name:
         Dim dRow As System.Data.DataRow
         For i = 1 To Target.Count
             dRow = dt.NewRow()
-            dRow.Item("Index") = CInt(i)
+            dRow.Item("Index") = i
             dRow.Item("Name") = Target(i)
             dt.Rows.Add(dRow)
         Next

@@ -43,8 +43,8 @@ Partial Module WizardUtil
     ''' </summary>
     Public Sub InitKinClass(ByVal MyKinModule As KINPROCLib.KinModule, ByVal ncls As Short)
         Dim OldCount As Short
-        Dim s, j, r As Short
-        Dim MyKinCls As New KINPROCLib.KinCls
+        Dim s, j As Short
+        Dim MyKinCls As KINPROCLib.KinCls
 
         OldCount = MyKinModule.KinCls.Count
         If OldCount > ncls Then
@@ -52,7 +52,7 @@ Partial Module WizardUtil
                 ' The collection is 1-based and shifts down after each Remove, so index ncls+1 is
                 ' removed once per surplus item. For example, with OldCount 5 and ncls 3, index 4
                 ' is removed twice.
-                MyKinModule.KinCls.Remove((ncls + 1))
+                MyKinModule.KinCls.Remove(ncls + 1)
             Next j
         ElseIf OldCount < ncls Then
             For s = OldCount + 1 To ncls
@@ -62,7 +62,7 @@ Partial Module WizardUtil
                 ' New classes start with an empty name. InfoSummary and GenerateTemplate build
                 ' names from it, such as "ClsParam" with no prefix, until the class is renamed.
                 MyKinCls.Name = ""
-                r = MyKinModule.KinCls.Add(MyKinCls)
+                MyKinModule.KinCls.Add(MyKinCls)
                 MyKinCls = Nothing
             Next s
         End If
@@ -74,13 +74,13 @@ Partial Module WizardUtil
     ''' </summary>
     Public Sub InitVars(ByVal MyVars As KINPROCLib.VarColl, ByVal NamePrefix As String, ByVal nvar As Short)
         Dim OldCount As Short
-        Dim s, j, r As Short
-        Dim MyVar As New KINPROCLib.Var
+        Dim s, j As Short
+        Dim MyVar As KINPROCLib.Var
 
         OldCount = MyVars.Count
         If OldCount > nvar Then
             For j = nvar + 1 To OldCount
-                MyVars.Remove((nvar + 1))
+                MyVars.Remove(nvar + 1)
             Next j
         ElseIf OldCount < nvar Then
 
@@ -88,8 +88,8 @@ Partial Module WizardUtil
                 MyVar = New KINPROCLib.Var
                 ' Numbering continues from the old count, so existing names stay unchanged. For
                 ' example, NamePrefix "Mod" growing from 3 to 5 adds "ModVar4" and "ModVar5".
-                MyVar.Name = NamePrefix & "Var" & CInt(s)
-                r = MyVars.Add(MyVar)
+                MyVar.Name = NamePrefix & "Var" & s
+                MyVars.Add(MyVar)
                 MyVar = Nothing
             Next s
         End If
@@ -101,19 +101,19 @@ Partial Module WizardUtil
     ''' </summary>
     Public Sub InitEqns(ByVal MyEqns As KINPROCLib.StrColl, ByVal NamePrefix As String, ByVal nEqn As Short)
         Dim OldCount As Short
-        Dim s, j, r As Short
+        Dim s, j As Short
 
         OldCount = MyEqns.Count
         If OldCount > nEqn Then
             For j = nEqn + 1 To OldCount
-                MyEqns.Remove((nEqn + 1))
+                MyEqns.Remove(nEqn + 1)
             Next j
         ElseIf OldCount < nEqn Then
 
             For s = OldCount + 1 To nEqn
                 ' New placeholder equations are numbered like variables. For example, growing from
                 ' 1 to 2 with "Rxn" adds "RxnEqn2".
-                r = MyEqns.Add(NamePrefix & "Eqn" & CStr(s))
+                MyEqns.Add(NamePrefix & "Eqn" & CStr(s))
             Next s
         End If
     End Sub

@@ -124,18 +124,14 @@ ErrHandler:
 	
 	Private Sub TxtID_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtID.KeyDown
 		Dim KeyCode As Short = eventArgs.KeyCode
-		' Modifier keys sit in the high word of KeyData. For example, Shift+Enter is &H1000D, and
-		' &H1000D \ &H10000 = 1.
-		Dim Shift As Short = eventArgs.KeyData \ &H10000
 		
-        Dim Cancel As Boolean
 		Select Case KeyCode
 			Case System.Windows.Forms.Keys.Escape 'press "ESC" key
 			Case System.Windows.Forms.Keys.Enter 'press "Enter" key
 				' This args object is created here and not kept, so its Cancel value is never read
 				' back. Only the side effects matter: messages, filling KinClass, and focus moving
 				' to CmdCompile on success.
-				Call TxtID_Validating(TxtID, New System.ComponentModel.CancelEventArgs(Cancel))
+				Call TxtID_Validating(TxtID, New System.ComponentModel.CancelEventArgs(False))
 			Case System.Windows.Forms.Keys.Up
 			Case System.Windows.Forms.Keys.Down
 		End Select
@@ -159,7 +155,7 @@ ErrHandler:
         ' Cancel is set to True by any failed check and written back at EventExitSub, which keeps
         ' focus in TxtID.
         Dim Cancel As Boolean = eventArgs.Cancel
-        Dim Index As Object = Nothing
+        Dim Index As Short
         Dim ModName As String
         Dim MsgString As String
 

@@ -23,7 +23,6 @@ Friend Class frmCreateRxnStruct
 
     Private Sub cmdOK_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdOK.Click
 
-        Dim ActSON As Object
         Dim oStruct As Object
         Dim item As Object
         Dim bStructCon As Boolean
@@ -49,7 +48,7 @@ Friend Class frmCreateRxnStruct
             ' "Rxn_1" passes; "Rxn-1" is rejected.
             For i = 1 To j
                 strChar = Mid(sRxnStructName, i, 1)
-                lCharPos = CShort(InStr(1, sAllowedChars, UCase(strChar), CompareMethod.Text))
+                lCharPos = InStr(1, sAllowedChars, UCase(strChar), CompareMethod.Text)
                 If lCharPos = 0 Then
                     MsgBox("Specified name is not valid", MsgBoxStyle.Exclamation, "Create Reaction Structure")
                     txtname.Text = ""
@@ -59,7 +58,7 @@ Friend Class frmCreateRxnStruct
             strChar = Mid(sRxnStructName, 1, 1)
 
             ' The first character must be a letter, so "1Rxn" and "_Rxn" are rejected.
-            lCharPos = CShort(InStr(1, sFirstChars, UCase(strChar), CompareMethod.Text))
+            lCharPos = InStr(1, sFirstChars, UCase(strChar), CompareMethod.Text)
             If lCharPos = 0 Then
                 MsgBox("Name should start with an alphabetical character.", MsgBoxStyle.Exclamation, "Create Reaction Structure")
                 txtname.Text = ""
@@ -79,8 +78,7 @@ Friend Class frmCreateRxnStruct
                     Next oStruct
 
                     If bGlobStruct = False Then
-                        ActSON = item.AddStructure("ARTRxnCfg", sRxnStructName)
-                        oStruct = ActSON
+                        item.AddStructure("ARTRxnCfg", sRxnStructName)
                         Dim cLaunchThisView As String
                         ' The view path assumes the container is named "Reactions".
                         cLaunchThisView = "Reactions." & sRxnStructName & ".Configure"
@@ -107,8 +105,7 @@ Friend Class frmCreateRxnStruct
                 item = ACMSim.Flowsheet.Reactions
 
 
-                ActSON = item.AddStructure("ARTRxnCfg", sRxnStructName)
-                oStruct = ActSON
+                item.AddStructure("ARTRxnCfg", sRxnStructName)
                 Dim cLaunchThisView As String
                 cLaunchThisView = "Reactions." & sRxnStructName & ".Configure"
                 ACMSim.Application.ActiveDocument.LaunchFormView(cLaunchThisView)
@@ -117,7 +114,6 @@ Friend Class frmCreateRxnStruct
             End If
         End If
 
-        ActSON = Nothing
         item = Nothing
 
         ' Every rejection clears the text, which disables OK again. The dialog closes only after a
@@ -142,7 +138,6 @@ Friend Class frmCreateRxnStruct
 
     Private Sub TxtName_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles txtname.KeyDown
         Dim KeyCode As Short = eventArgs.KeyCode
-        Dim Shift As Short = eventArgs.KeyData \ &H10000
 
 
         ' Mono raises no HelpRequested for F1, so the key asks for help here; suppressing the key

@@ -22,7 +22,7 @@ Partial Friend Class frmWizard
         ' Limits the name to 12 characters. The longest suffix added below is "RxnParam" (8), so
         ' derived names stay within 20 characters.
         If Len(strValue) > 12 Then
-            MsgBox("Name can not be longer than 12 characters.", MsgBoxStyle.OkOnly + MsgBoxStyle.OkOnly, "Reactions model wizard")
+            MsgBox("Name can not be longer than 12 characters.", MsgBoxStyle.OkOnly, "Reactions model wizard")
             CheckValidation = False
             Exit Function
         End If
@@ -114,7 +114,7 @@ Partial Friend Class frmWizard
 		
 		' The five count boxes are loaded from the stored collections, so the spinners show what
 		' the class already declares.
-		objKinCls0 = MyKinModule.KinCls.Item((strCls0Selected))
+		objKinCls0 = MyKinModule.KinCls.Item(strCls0Selected)
 		' bInitial keeps the count rules quiet while the chosen class's counts are loaded one by one.
 		bInitial = True
 		NUDCls0.Value = objKinCls0.NDCls.Var.Count

@@ -266,7 +266,6 @@ Partial Friend Class frmWizard
 
     Private Sub TxtParent_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtParent.KeyDown
         Dim KeyCode As Short = eventArgs.KeyCode
-        Dim Shift As Short = eventArgs.KeyData \ &H10000
 
         Select Case KeyCode
             Case System.Windows.Forms.Keys.Escape
@@ -562,7 +561,7 @@ Partial Friend Class frmWizard
         If bInitial Then Exit Sub
         ' A count of zero is refused with a message only. The classes from the previous count
         ' stay in MyKinModule and the grid.
-        If NUDNcl.Value = "0" Then
+        If NUDNcl.Value = 0 Then
             MsgBox("Kinetic module has to have at least one reaction class.", MsgBoxStyle.OkOnly, "Reactions model wizard")
             Exit Sub
         End If

@@ -72,16 +72,13 @@ Partial Friend Class frmWizard
     ''' Every step panel is hidden, so only the one SetStep chooses becomes visible.
     ''' </summary>
     Private Sub HideAllFrames()
-        Dim i As Short
-        For i = 0 To 6
-            fraStep_0.Visible = False
-            fraStep_1.Visible = False
-            fraStep_2.Visible = False
-            fraStep_3.Visible = False
-            fraStep_4.Visible = False
-            fraStep_5.Visible = False
-            fraStep_6.Visible = False
-        Next i
+        fraStep_0.Visible = False
+        fraStep_1.Visible = False
+        fraStep_2.Visible = False
+        fraStep_3.Visible = False
+        fraStep_4.Visible = False
+        fraStep_5.Visible = False
+        fraStep_6.Visible = False
     End Sub
 
     Private Sub Form_Terminate()
@@ -94,7 +91,6 @@ Partial Friend Class frmWizard
 
     Private Sub frmWizard_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         Dim KeyCode As Short = eventArgs.KeyCode
-        Dim Shift As Short = eventArgs.KeyData \ &H10000
 
         Select Case (KeyCode)
             ' F1 opens the same help as the Help button.
@@ -138,11 +134,9 @@ Partial Friend Class frmWizard
         TemplateFail, TemplateFailText, CheckCompact.CheckState)
         'be careful to write to the parent component here!!!
         Me.Close()
-        Dim Name As String
-        Name = MyKinModule.Name
         Dim ConfirmForm As frmConfirm
         ConfirmForm = New frmConfirm()
-        ConfirmForm.SetObj(Name, TemplateSucceed, TemplateFail, TemplateFailText)
+        ConfirmForm.SetObj(MyKinModule.Name, TemplateSucceed, TemplateFail, TemplateFailText)
         ConfirmForm.ShowDialog()
         ConfirmForm.Dispose()
     End Sub
@@ -290,15 +284,13 @@ Partial Friend Class frmWizard
 
     Private Sub TxtID_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TxtID.KeyDown
         Dim KeyCode As Short = eventArgs.KeyCode
-        Dim Shift As Short = eventArgs.KeyData \ &H10000
 
         Select Case (KeyCode)
             Case System.Windows.Forms.Keys.Escape
 
-            ' Enter runs the validation at once instead of waiting for focus to leave the box. A
-            ' Nothing argument starts Cancel as False.
+            ' Enter runs the validation at once instead of waiting for focus to leave the box.
             Case System.Windows.Forms.Keys.Enter
-                TxtID_Validating(TxtID, New System.ComponentModel.CancelEventArgs(Nothing))
+                TxtID_Validating(TxtID, New System.ComponentModel.CancelEventArgs(False))
 
             Case System.Windows.Forms.Keys.Up
 

@@ -29,7 +29,6 @@ Module modWizard
     Public Function GetResString(ByVal nRes As Short) As String
         Dim sBuffer As String
         Dim sKey As String
-        Dim sNext As String
         Do
             sBuffer = My.Resources.ResourceManager.GetString("str" & CStr(nRes))
             If Right(sBuffer, 1) = "_" Then
