@@ -29,7 +29,7 @@ Partial Friend Class frmWizard
         InitialTable()
         FinishGrid()
 
-        SetStep(0)
+        SetStep(STEP_INTRO)
         ' This is set after LoadResStrings, so it overrides any resource text for this label.
         lblStep_0.Text = _
        "The wizard gathers information about the kinetic module, and then generates the " & _
@@ -152,18 +152,18 @@ Partial Friend Class frmWizard
         HideAllFrames()
 
         Select Case nStep
-            Case 0
+            Case STEP_INTRO
                 fraStep_0.Visible = True
-            Case 1
+            Case STEP_1
                 TxtID.Text = MyKinModule.Name
                 fraStep_1.Visible = True
                 TxtID.Focus()
                 ' The whole name is selected so that typing replaces it.
                 TxtID.SelectionStart = 0
                 TxtID.SelectionLength = Len(TxtID.Text)
-            Case 2
+            Case STEP_2
                 fraStep_2.Visible = True
-            Case 3
+            Case STEP_3
                 fraStep_3.Visible = True
                 bInitial = True
 
@@ -179,7 +179,7 @@ Partial Friend Class frmWizard
                 Else
                     NUDNcl.Focus()
                 End If
-            Case 4
+            Case STEP_4
                 ' If the name grid is incomplete, the wizard stays on step 3. nStep is lowered so
                 ' that the caption and the navigation buttons describe the panel actually shown.
                 canContinue = NameGridComplete()
@@ -194,9 +194,9 @@ Partial Friend Class frmWizard
                     nStep = nStep - 1
                     fraStep_3.Visible = True
                 End If
-            Case 5
+            Case STEP_5
                 fraStep_5.Visible = True
-            Case 6
+            Case STEP_FINISH
                 InfoSummary(MyKinModule, vbSummary)
                 TxtSummary.Text = vbSummary
                 mbFinishOK = True
@@ -249,10 +249,10 @@ Partial Friend Class frmWizard
         ' count from the panel on screen.
         mnCurStep = nStep
 
-        If mnCurStep = 0 Then
+        If mnCurStep = STEP_INTRO Then
             btnBack.Enabled = False
             btnNext.Enabled = True
-        ElseIf mnCurStep = 6 Then
+        ElseIf mnCurStep = STEP_FINISH Then
             btnNext.Enabled = False
             btnBack.Enabled = True
         Else
@@ -269,16 +269,16 @@ Partial Friend Class frmWizard
 
     Private Sub SetCaption(ByVal nStep As Short)
         ' nStep is zero-based. For example, step 0 shows "step 1 of 7".
-        Me.Text = "ART Reactions Model Wizard - step " & CStr(nStep + 1) & " of " & CStr(7)
+        Me.Text = FRM_TITLE & " - step " & CStr(nStep + 1) & " of " & CStr(NUM_STEPS)
     End Sub
 
     Private Sub chkShowIntro_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles chkShowIntro.CheckStateChanged
         ' Checked and Indeterminate both count as True. Unchecked saves Nothing in place of the
         ' ShowIntro marker.
         If chkShowIntro.CheckState Then
-            SaveSetting("Wizards", "WizardTemplate", INTRO_KEY, SHOW_INTRO)
+            SaveSetting(APP_CATEGORY, WIZARD_NAME, INTRO_KEY, SHOW_INTRO)
         Else
-            SaveSetting("Wizards", "WizardTemplate", INTRO_KEY, Nothing)
+            SaveSetting(APP_CATEGORY, WIZARD_NAME, INTRO_KEY, Nothing)
         End If
     End Sub
 
