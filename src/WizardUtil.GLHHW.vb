@@ -4,8 +4,6 @@ Imports Infragistics.Win
 Imports Infragistics.Win.UltraWinGrid
 Imports KINPROCLib
 
-Imports ACM_WIZARD_UTILITES_LIBRARY
-
 Partial Module WizardUtil
 
    ''' <summary>

@@ -1,8 +1,5 @@
-Imports ACMSimInterfaces.ACMSimInterface
-Imports ObionicsLibrary.Obionics
 Imports AspenCustomModelerLibrary
 Imports KINPROCLib
-Imports UnitConvLib
 Partial Module WizardUtil
 
     ''' <summary>

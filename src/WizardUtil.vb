@@ -1,8 +1,5 @@
 Partial Module WizardUtil
 
-    ''' <summary>
-    ''' Not referenced by any code in this module.
-    ''' </summary>
     Public Const Indent As String = "   "
     Public Const Banner As String = "/*" + vbNewLine + _
         "  Aspen Custom Modeler (TM) Library" + vbNewLine + _

@@ -1,8 +1,6 @@
 Option Strict Off
 Option Explicit On
 
-Imports ACM_ReactorLib
-
 Partial Friend Class frmWizard
     Inherits System.Windows.Forms.Form
 
